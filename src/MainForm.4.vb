@@ -1,0 +1,531 @@
+Option Compare Text
+
+Imports System.ComponentModel
+Imports System.IO
+Imports System.Runtime.InteropServices
+Imports System.Web
+
+Imports ICSharpCode.SharpZipLib.Zip
+
+Imports IxvoNia.PublicStuff
+
+Imports mshtml
+Imports System.Xml
+
+Partial Public Class MainForm
+	Inherits System.Windows.Forms.Form
+
+	Private Sub ProcessGPX()
+		'############################################################################################
+		Dim outputDir As String
+		'############################################################################################
+		Dim gpxWPT As New Collection
+		'############################################################################################
+		Dim tmpC0 As cacheClass
+		Dim tmpC1 As cacheImageClass
+		'############################################################################################
+		Dim xReader As XmlReader
+		Dim xReaderSettings As XmlReaderSettings
+		Dim fileName() As String
+		Dim filesDir As Integer
+		'############################################################################################
+		Dim gpx_WPT As String
+		Dim cacheListFileName As String
+		Dim cacheList As String
+		'############################################################################################
+		Dim lCou2 As Integer
+		Dim lCou4 As Integer
+		Dim lCou3 As Integer
+		Dim cacheIDLen As Integer
+		Dim idxFile As Integer
+		Dim picName As String
+		'############################################################################################
+		Dim updStatText1 As Integer
+		'############################################################################################
+		Dim urlLst As String
+		Dim urlCntr As Integer
+		Dim Cnt As Integer
+		'############################################################################################
+		Dim UpdateData As New UpdateStatusEventArgs
+		'############################################################################################
+		Dim inWackel As Boolean
+		Dim attributeImagePath As String
+		'############################################################################################
+		If zipfile <> "" Then
+			UnzipGPXFile(zipfile)
+		End If
+		outputDir = outputPath & "\" & Path.GetFileNameWithoutExtension(gpxFile) & "\"
+		If Not Directory.Exists(outputDir) Then
+			Try
+				MkDir(outputDir)
+			Catch ex As Exception
+				MsgBox(rpl(My.Resources.Message1019, outputDir), MsgBoxStyle.Exclamation)
+				Exit Sub
+			End Try
+		End If
+		cancelFlag = False
+		UpdateData.GUIEnabled = False
+		UpdateData.boxText1 = ""
+		UpdateData.boxText2 = ""
+		UpdateData.boxText3 = ""
+		UpdateData.boxText4 = My.Resources.Message1020
+		UpdateData.progressCur = 0
+		UpdateData.progressMax = 0
+		UpdateStatus(Me, UpdateData)
+		inWackel = False
+		tmpC0 = New cacheClass
+		tmpC1 = New cacheImageClass
+		xReaderSettings = New XmlReaderSettings
+		' Fragment conformance and disabled character checks let the reader accept files that are
+		' not one well-formed document or that contain invalid characters.
+		xReaderSettings.ConformanceLevel = ConformanceLevel.Fragment
+		xReaderSettings.IgnoreWhitespace = True
+		xReaderSettings.IgnoreComments = True
+		xReaderSettings.CheckCharacters = False
+		xReader = XmlReader.Create(gpxFile, xReaderSettings)
+		Try
+			Do While xReader.Read
+				' inWackel is true only between wpt tags, so name, url and type elements outside a
+				' waypoint are ignored.
+				If LCase(xReader.Name) = "wpt" And xReader.NodeType = XmlNodeType.Element Then
+					tmpC0 = New cacheClass
+					inWackel = True
+					If xReader.HasAttributes Then
+						Do While xReader.MoveToNextAttribute
+							If LCase(xReader.Name) = "lat" Then
+								tmpC0.lat = Val(xReader.Value)
+							ElseIf LCase(xReader.Name) = "lon" Then
+								tmpC0.lon = Val(xReader.Value)
+							End If
+						Loop
+					End If
+				ElseIf LCase(xReader.Name) = "name" And inWackel = True Then
+					tmpC0.id = xReader.ReadString
+				ElseIf LCase(xReader.Name) = "url" And inWackel = True Then
+					tmpC0.url = xReader.ReadString
+				ElseIf LCase(xReader.Name) = "wpt" And xReader.NodeType = XmlNodeType.EndElement And inWackel = True Then
+					inWackel = False
+					' With Option Compare Text this prefix test ignores case. A Collection key
+					' that already exists throws, which is ignored, so the first waypoint with an
+					' id wins.
+					If Mid(tmpC0.id, 1, 2) = "GC" Then
+						Try
+							gpxWPT.Add(tmpC0, tmpC0.id)
+						Catch ex As Exception
+							' do nothing
+						End Try
+					End If
+				ElseIf LCase(xReader.Name) = "type" And inWackel = True Then
+					tmpC0.type = xReader.ReadString
+				ElseIf (LCase(xReader.Name) = "groundspeak:logs" And xReader.NodeType = XmlNodeType.Element) Then
+					' do nothing
+				ElseIf (LCase(xReader.Name) = "groundspeak:logs" And xReader.NodeType = XmlNodeType.EndElement) Then
+					' do nothing
+				ElseIf LCase(xReader.Name) = "groundspeak:attribute" And xReader.NodeType = XmlNodeType.Element And xReader.HasAttributes Then
+					tmpC0.attributes.Add(New Attribute(CInt(Int(xReader.GetAttribute("id"))), xReader.GetAttribute("inc") = "1"))
+				End If
+			Loop
+			xReader.Close()
+		Catch ex As Exception
+			If showError Then
+				MsgBox(rpl(My.Resources.Message1035, ex.Message), MsgBoxStyle.Exclamation)
+			End If
+		End Try
+		UpdateData.boxText1 = Trim(Str(gpxWPT.Count)) & " " & My.Resources.Message1021
+		UpdateData.progressMax = gpxWPT.Count
+		UpdateStatus(Me, UpdateData)
+		If cleanupImg = 1 Then
+			UpdateData.boxText2 = My.Resources.Message1022
+			UpdateStatus(Me, UpdateData)
+			fileName = Directory.GetFiles(outputDir, "*.jpg")
+			For filesDir = LBound(fileName) To UBound(fileName)
+				gpx_WPT = Path.GetFileName(fileName(filesDir))
+				' The text before the first underscore is taken as the cache id, so "GC12AB_x.jpg"
+				' belongs to GC12AB. Names without an underscore, or starting with one, are never
+				' deleted.
+				idxFile = InStr(gpx_WPT, "_", CompareMethod.Text)
+				If idxFile > 1 Then
+					If Not gpxWPT.Contains(Mid(gpx_WPT, 1, idxFile - 1)) Then
+						Try
+							Kill(fileName(filesDir))
+						Catch
+						End Try
+					End If
+				End If
+			Next
+		End If
+		lCou2 = Directory.GetFiles(outputDir).Length
+		UpdateData.boxText2 = Trim(Str(lCou2)) & " " & My.Resources.Message1010
+		UpdateStatus(Me, UpdateData)
+		cacheListFileName = outputDir & "cachelist.dat"
+		cacheList = ""
+		If File.Exists(cacheListFileName) Then
+			cacheList = File.ReadAllText(cacheListFileName)
+		End If
+		urlLst = ""
+		urlCntr = 0
+		For filesDir = 1 To gpxWPT.Count
+			tmpC0 = gpxWPT(filesDir)
+			UpdateData.progressCur = filesDir
+			UpdateData.boxText3 = Trim(Str(filesDir)) & " - " & tmpC0.id
+			UpdateStatus(Me, UpdateData)
+			If cancelFlag Then
+				Exit For
+			End If
+			If createAttributes = 1 AndAlso tmpC0.attributes.Count > 0 Then
+				attributeImagePath = outputDir & tmpC0.id & "_Attributes.jpg"
+				If IsInOutputDir(outputDir, attributeImagePath) Then
+					If File.Exists(attributeImagePath) Then
+						File.Delete(attributeImagePath)
+					End If
+					' The attribute picture is 200×320 and is redrawn on every run, replacing the
+					' old one.
+					With PaintAttributesImage(tmpC0.attributes, 200, 320)
+						.Save(attributeImagePath, Imaging.ImageFormat.Jpeg)
+						.Dispose()
+					End With
+				End If
+			End If
+			'############################################################################################
+			If getAllFiles <> 2 AndAlso Not (selMode = 2 And InStr(cacheList, tmpC0.id, CompareMethod.Text) > 0) Then
+				If InStr(cacheList, tmpC0.id, CompareMethod.Text) = 0 Then
+					cacheList = cacheList & tmpC0.id & vbCrLf
+				End If
+				'##########################################################################################
+				If Not (selMode = 1 And CacheHasImages(outputDir, tmpC0.id)) Then
+					urlLst = urlLst + IIf(urlLst <> "", ",", "") + tmpC0.id
+					urlCntr += 1
+					' Ids go to the web service in batches of up to 50. The batch is also sent at
+					' the last cache so a partial batch is not left over.
+					If urlCntr >= 50 Or filesDir = gpxWPT.Count Then
+						Dim wsData() As WS_Geocache = WebService.GetGeocacheLiveData(urlLst, useCookie)
+						If wsData IsNot Nothing Then
+							For Each tmpCache As WS_Geocache In wsData
+								If tmpCache.images IsNot Nothing AndAlso tmpCache.images.Count > 0 Then
+									' referenceCode is used as the Collection key, so it has to
+									' match the GPX name of the cache.
+									Dim bmwCache As cacheClass = gpxWPT(tmpCache.referenceCode)
+									For Each tmpImage As WS_Image In tmpCache.images
+										' Images are matched by URL, so an image already in the
+										' list is not added twice.
+										tmpC1 = bmwCache.getImageByURL(tmpImage.url)
+										If tmpC1 Is Nothing Then
+											tmpC1 = New cacheImageClass
+											tmpC1.text = tmpImage.description
+											tmpC1.url = tmpImage.url
+											bmwCache.imageList.Add(tmpC1)
+										End If
+									Next
+								End If
+							Next
+						End If
+						urlLst = ""
+						urlCntr = 0
+						' Exports with more than 1500 caches wait 1.5 s after each batch. For 3000
+						' caches that is 60 batches and at least 90 s.
+						If gpxWPT.Count > 1500 Then
+							System.Threading.Thread.Sleep(1500)
+						End If
+					End If
+					'##########################################################################################
+				End If
+			End If
+			'############################################################################################
+		Next
+		For filesDir = 1 To gpxWPT.Count
+			tmpC0 = gpxWPT(filesDir)
+			UpdateData.progressCur = filesDir
+			UpdateData.boxText3 = Trim(Str(filesDir)) & " - " & tmpC0.id
+			UpdateStatus(Me, UpdateData)
+			updStatText1 = 0
+			If cancelFlag Then
+				Exit For
+			End If
+			If tmpC0.imageList.Count Then
+				' Repeated captions get numbered suffixes so each image gets its own file name.
+				' cacheIDLen keeps the bare caption's length, so later matches replace the suffix
+				' instead of stacking it. Three images titled "Spoiler" become "Spoiler", "Spoiler
+				' (1)" and "Spoiler (2)".
+				For lCou4 = 2 To tmpC0.imageList.Count
+					tmpC1 = tmpC0.imageList(lCou4 - 1)
+					cacheIDLen = Len(tmpC1.text)
+					Cnt = 0
+					For lCou3 = 1 To lCou4 - 1
+						If tmpC1.text = tmpC0.imageList(lCou3 - 1).text Then
+							Cnt = Cnt + 1
+							tmpC1.text = Mid(tmpC1.text, 1, cacheIDLen) & " (" & Cnt.ToString & ")"
+						End If
+					Next
+				Next
+				For Each tmpC1 In tmpC0.imageList
+					' This reads as (getAllFiles = 0) = False, so any nonzero getAllFiles takes
+					' every image, and 0 takes only captions that isSpoilerImage accepts.
+					If getAllFiles = 0 = False OrElse isSpoilerImage(tmpC1.text) = True Then
+						' The name is id, underscore and HTML-decoded caption, with characters not
+						' allowed in Windows names removed or turned into spaces, and quotes
+						' turned into apostrophes. The whole name is cut to 100 characters before
+						' ".jpg". "GC12AB" with "Ort: Baum/Stein" gives "GC12AB_Ort  Baum
+						' Stein.jpg".
+						picName = outputDir & Mid(tmpC0.id & "_" & Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Trim(HttpUtility.HtmlDecode(tmpC1.text)), "?", ""), "*", ""), "&", ""), ":", " "), "/", " "), "\", " "), "<", " "), ">", " "), """", "'"), vbCrLf, " "), 1, 100) & ".jpg"
+						If File.Exists(picName) = False AndAlso IsInOutputDir(outputDir, picName) Then
+							updStatText1 += 1
+							UpdateData.boxText3 = Str(filesDir) & " - " & tmpC0.id & " (" & Trim(Str(updStatText1)) & ")"
+							UpdateStatus(Me, UpdateData)
+							Try
+								DownloadImage.ImageLocation = tmpC1.url
+								DownloadImage.Load()
+								' Size limits are checked before rotation, so they apply to the
+								' orientation as downloaded.
+								If spoilerMax_Active Then
+									ResizeImageToMax()
+								End If
+								' Mode 1 turns landscape images into portrait and mode 2 turns
+								' portrait into landscape. Both turn by 270°, and square images
+								' are left unchanged.
+								If rotateImage = 1 AndAlso DownloadImage.Image.Width > DownloadImage.Image.Height Then
+									DownloadImage.Image.RotateFlip(RotateFlipType.Rotate270FlipNone)
+								ElseIf rotateImage = 2 AndAlso DownloadImage.Image.Height > DownloadImage.Image.Width Then
+									DownloadImage.Image.RotateFlip(RotateFlipType.Rotate270FlipNone)
+								End If
+								Try
+									DownloadImage.Image.Save(picName, Imaging.ImageFormat.Jpeg)
+									DownloadImage.Image.Dispose()
+									lCou2 = lCou2 + 1
+									UpdateData.boxText2 = Trim(Str(lCou2)) & " " & My.Resources.Message1010
+									UpdateStatus(Me, UpdateData)
+									If addCoordinates = 1 Then
+										AddGeoTagToImage(tmpC0, picName)
+									End If
+								Catch ex As Exception
+									If showError Then
+										If MsgBox(rpl(My.Resources.Message1024, picName, tmpC0.id, ex.Message), MsgBoxStyle.Exclamation + MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
+											cancelFlag = True
+										End If
+									End If
+								End Try
+							Catch ex As Exception
+								If showError Then
+									If MsgBox(rpl(My.Resources.Message1025, tmpC1.text, tmpC0.id, ex.Message), MsgBoxStyle.Exclamation + MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
+										cancelFlag = True
+									End If
+								End If
+							End Try
+						End If
+					End If
+				Next
+				' Cancel chosen in an error prompt takes effect only after the remaining images of
+				' the current cache.
+				If cancelFlag Then
+					Exit For
+				End If
+				' The delay is in seconds and applies only after caches that have images.
+				If dnlDelay > 0 Then
+					System.Threading.Thread.Sleep(dnlDelay * 1000)
+				End If
+			End If
+		Next
+		Try
+			' File.WriteAllText cannot overwrite a hidden file, so the Hidden attribute is cleared
+			' first. Errors are ignored because the file does not exist on the first run.
+			File.SetAttributes(cacheListFileName, FileAttributes.Normal)
+		Catch
+		End Try
+		Try
+			File.WriteAllText(cacheListFileName, cacheList)
+			File.SetAttributes(cacheListFileName, FileAttributes.Hidden)
+		Catch
+		End Try
+		UpdateData.GUIEnabled = True
+		UpdateData.boxText4 = IIf(cancelFlag, My.Resources.Message1026, My.Resources.Message1013)
+		UpdateStatus(Me, UpdateData)
+		' The next step starts by itself only when the run was not cancelled and its button is
+		' enabled.
+		If Not cancelFlag And startOption = 1 And Button2.Enabled Then
+			Button2_Click(vbNull, New System.EventArgs)
+		ElseIf Not cancelFlag And startOption = 2 And Button3.Enabled Then
+			Button3_Click(vbNull, New System.EventArgs)
+		End If
+		FlushMemory()
+		FinishThread(Me, EventArgs.Empty)
+	End Sub
+
+	Private Function IsInOutputDir(ByVal outputDir As String, ByVal filePath As String) As Boolean
+		Try
+			Dim baseFull As String = Path.GetFullPath(outputDir)
+			If Not baseFull.EndsWith(Path.DirectorySeparatorChar.ToString()) Then
+				baseFull &= Path.DirectorySeparatorChar
+			End If
+			' The trailing separator keeps a sibling folder such as "...\GPX2\" from passing as a
+			' prefix of "...\GPX\". A path that GetFullPath rejects counts as outside.
+			Return Path.GetFullPath(filePath).StartsWith(baseFull, StringComparison.OrdinalIgnoreCase)
+		Catch
+			Return False
+		End Try
+	End Function
+
+	Private Function CacheHasImages(ByVal outputDir As String, ByVal id As String) As Boolean
+		For Each fileStr As String In Directory.GetFiles(outputDir, id & "*.*")
+			' The attribute picture does not count as a downloaded image.
+			If InStr(fileStr, "_Attributes.jpg", CompareMethod.Text) = 0 Then
+				Return True
+			End If
+		Next
+		Return False
+	End Function
+
+	Private Function GetAttribute(ByVal element As IHTMLElement, ByVal attribute As String) As String
+		' A missing attribute comes back as DBNull and is returned as an empty string.
+		If IsDBNull(element.getAttribute(attribute, 0)) = True Then
+			Return ("")
+		Else
+			Return (element.getAttribute(attribute, 0))
+		End If
+	End Function
+
+	''' <summary>
+	''' A caption needs at least one spoilerText term and no spoilerExclude term. An empty
+	''' spoilerText list rejects every caption.
+	''' </summary>
+	Public Function isSpoilerImage(ByVal imageText As String) As Boolean
+		Dim tValue As Boolean = False
+		Dim searchText As String
+		For Each searchText In spoilerText
+			If InStr(LCase(imageText), searchText, CompareMethod.Text) > 0 Then
+				tValue = True
+				Exit For
+			End If
+		Next
+		If Not tValue = True Then
+			Return False
+		End If
+		For Each searchText In spoilerExclude
+			If InStr(LCase(imageText), searchText, CompareMethod.Text) > 0 Then
+				tValue = False
+				Exit For
+			End If
+		Next
+		Return tValue
+	End Function
+
+	Private Function GetGarminGPXDirectory() As String
+		Dim fbd As New FolderBrowserDialog
+		fbd.SelectedPath = GetSetting("GarminDownloadHandler", "Settings", "GPXPath")
+		' If the stored folder no longer exists, OK carries on to the dialog and Cancel aborts.
+		If fbd.SelectedPath <> "" And Not Directory.Exists(fbd.SelectedPath) Then
+			If MsgBox(rpl(My.Resources.Message1014, fbd.SelectedPath), MsgBoxStyle.Exclamation + MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
+				Return ""
+			End If
+		End If
+		' ------------
+		fbd.ShowNewFolderButton = False
+		fbd.Description = My.Resources.Message1031 + IIf(fbd.SelectedPath <> "", " " & rpl(My.Resources.Message1016, fbd.SelectedPath), "")
+		If fbd.ShowDialog() = DialogResult.Cancel Then
+			Return ""
+		End If
+		' The choice is saved before the existence check.
+		SaveSetting("GarminDownloadHandler", "Settings", "GPXPath", fbd.SelectedPath)
+		If Not Directory.Exists(fbd.SelectedPath) Then
+			MsgBox(My.Resources.Message1017, MsgBoxStyle.Exclamation)
+			Return ""
+		Else
+			Return (fbd.SelectedPath)
+		End If
+	End Function
+
+	Private Sub EnableButton()
+		Button1.Enabled = gpxFile <> ""
+		Button2.Enabled = Button1.Enabled
+		Button3.Enabled = (Button1.Enabled And addCoordinates = 1)
+		MysteryTrackerToolStripMenuItem.Enabled = gpxFile <> ""
+		GeräteinformationAnzeigenToolStripMenuItem.Enabled = device.isAvailable
+		ImageoffsetToolStripMenuItem.Enabled = (addCoordinates = 1)
+		' #238
+		GPXInhaltAnzeigenToolStripMenuItem.Enabled = gpxFile <> ""
+		' #Gerät
+		If deviceAnalyze = 1 Then
+			' With device analysis on, spoiler copying needs a device that supports spoilers, and
+			' geotagging needs a device without that support. Both buttons are off when no device
+			' is found.
+			If Not device.isAvailable Or device.spoilerEnabled = False Then Button2.Enabled = False
+			If Not device.isAvailable Or device.spoilerEnabled = True Then Button3.Enabled = False
+		End If
+	End Sub
+
+	Private Sub ShowGPXFilename()
+		' A ZIP that exists is shown and stored in place of the GPX path.
+		If zipfile <> "" And gpxFile <> "" And File.Exists(zipfile) Then
+			Label3.Text = zipfile
+			Label4.Text = outputPath & "\" & Path.GetFileNameWithoutExtension(gpxFile) & "\"
+			SaveSetting("GarminDownloadHandler", "Settings", "GPXFile", gpxFile)
+			SaveSetting("GarminDownloadHandler", "Settings", "ZIPFile", zipfile)
+		ElseIf gpxFile <> "" And File.Exists(gpxFile) Then
+			Label3.Text = gpxFile
+			Label4.Text = outputPath & "\" & Path.GetFileNameWithoutExtension(gpxFile) & "\"
+			SaveSetting("GarminDownloadHandler", "Settings", "GPXFile", gpxFile)
+			SaveSetting("GarminDownloadHandler", "Settings", "ZIPFile", "")
+		ElseIf gpxFile <> "" Then
+			Label3.Text = My.Resources.Message1027
+			Label4.Text = "---"
+			gpxFile = ""
+		Else
+			Label3.Text = My.Resources.Message1028
+			Label4.Text = "---"
+			gpxFile = ""
+		End If
+		mysteryTrackerFile = ""
+	End Sub
+
+	Private Sub AddGeoTagToImage(ByVal cache As cacheClass, ByVal imageFile As String)
+		Dim addCoordinateProcess As New ProcessStartInfo
+		'############################################################################################
+		addCoordinateProcess.FileName = Path.GetDirectoryName(Application.ExecutablePath) & "\exiftool.exe"
+		' The latitude is moved by offsetMode × 0.0001 degrees toward the equator and the
+		' longitude is left unchanged. For example, 48.1 with offsetMode 2 becomes 48.0998. Str
+		' always writes a dot as the decimal sign.
+		addCoordinateProcess.Arguments = "" _
+				 & """" & Trim(imageFile) & """" _
+				 & " -GPS:GPSLatitudeRef=" & IIf(cache.lat > 0, "N", "S") _
+				 & " -GPS:GPSLatitude=" & Trim(Str(Math.Abs(cache.lat) - offsetMode * 0.0001)) _
+				 & " -GPS:GPSLongitudeRef=" & IIf(cache.lon > 0, "E", "W") _
+				 & " -GPS:GPSLongitude=" & Trim$(Str(Math.Abs(cache.lon))) _
+								 & " -GPS:GPSAltitudeRef=""Above Sea Level"" -GPS:GPSAltitude=0 -m -overwrite_original"
+		addCoordinateProcess.CreateNoWindow = True
+		addCoordinateProcess.WindowStyle = ProcessWindowStyle.Hidden
+		' Waiting means the file is fully rewritten before the next image is handled.
+		Process.Start(addCoordinateProcess).WaitForExit()
+	End Sub
+
+	Private Sub ResizeImageToMax()
+		Dim pic As PictureBox = DownloadImage
+		Dim Ratio As Decimal
+		Dim grphNew As Bitmap
+		Dim grphOld As Bitmap
+		If pic.Image.Width > spoilerMax_X Or pic.Image.Height > spoilerMax_Y Then
+			' One ratio fits both limits and keeps the aspect ratio. 4000×3000 with limits
+			' 1024×768 gives a ratio of 0.256 and a size of 1024×768.
+			Ratio = 1 / Math.Max(pic.Image.Width / spoilerMax_X, pic.Image.Height / spoilerMax_Y)
+			grphOld = New Bitmap(pic.Image)
+			grphNew = New Bitmap(CInt(grphOld.Width * Ratio), CInt(grphOld.Height * Ratio))
+			Graphics.FromImage(grphNew).DrawImage(grphOld, 0, 0, grphNew.Width + 1, grphNew.Height + 1)
+			pic.Image = grphNew
+		End If
+		pic = Nothing
+	End Sub
+
+
+	Private Sub WriteDebugLog(ByVal cache As String, ByVal text As String)
+		' minMB sets the width of the cache-id column.
+		File.AppendAllText(Path.GetDirectoryName(gpxFile) & "\debuglog.txt", Format(Now, "dd.MM.yy HH:mm:ss.fff") & " " & cache.PadRight(minMB) & text & vbCrLf)
+	End Sub
+
+	Public Sub FlushMemory()
+		' Finalizers run before the working set is trimmed. -1, -1 asks Windows to trim as much as
+		' it can.
+		GC.Collect()
+		GC.WaitForPendingFinalizers()
+		If (Environment.OSVersion.Platform = PlatformID.Win32NT) Then
+			SetProcessWorkingSetSize(Process.GetCurrentProcess.Handle, -1, -1)
+		End If
+	End Sub
+
+End Class
