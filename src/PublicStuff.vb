@@ -34,7 +34,8 @@ Module PublicStuff
         includes = New ArrayList
         excludes = New ArrayList
 
-        For Each lg In Split(text, vbCrLf)
+        ' Mono's settings file gives the saved line breaks back as vbLf alone.
+        For Each lg In Split(Replace(text, vbCrLf, vbLf), vbLf)
             If lg <> "" And Mid(lg, 1, 1) <> "-" Then
                 includes.Add(LCase(lg))
             ElseIf lg <> "" And Mid(lg, 1, 1) = "-" Then
