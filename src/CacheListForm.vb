@@ -186,7 +186,8 @@ Public Class CacheListForm
 
     Private Function GetCacheImage(ByVal type As String) As Image
 
-        Dim imBox As New PictureBox, filename As String, attDir As String
+        ' Under Mono, setting ImageLocation starts an asynchronous load unless WaitOnLoad is set.
+        Dim imBox As New PictureBox With {.WaitOnLoad = True}, filename As String, attDir As String
 
         If type = "Geocache|Traditional Cache" Then
             filename = "2.gif"
@@ -226,9 +227,9 @@ Public Class CacheListForm
             If Not System.IO.File.Exists(attDir + filename) Then
                 imBox.ImageLocation = "http://www.geocaching.com/images/wpttypes/sm/" + filename
                 imBox.Load()
-                imBox.Image.Save(attDir + filename)
+                imBox.Image.Save(Path.GetFullPath(attDir + filename))
             Else
-                imBox.Load(attDir + filename)
+                imBox.Load(Path.GetFullPath(attDir + filename))
             End If
             Return imBox.Image
         Catch ex As Exception
@@ -239,7 +240,8 @@ Public Class CacheListForm
 
     Private Function GetStarImage(ByVal value As String) As Image
 
-        Dim imBox As New PictureBox, filename As String, attDir As String
+        ' Under Mono, setting ImageLocation starts an asynchronous load unless WaitOnLoad is set.
+        Dim imBox As New PictureBox With {.WaitOnLoad = True}, filename As String, attDir As String
 
         ' A value "2.5" becomes "stars2_5.gif".
         filename = "stars" + Replace(value, ".", "_") + ".gif"
@@ -253,9 +255,9 @@ Public Class CacheListForm
             If Not System.IO.File.Exists(attDir + filename) Then
                 imBox.ImageLocation = "http://www.geocaching.com/images/stars/" + filename
                 imBox.Load()
-                imBox.Image.Save(attDir + filename)
+                imBox.Image.Save(Path.GetFullPath(attDir + filename))
             Else
-                imBox.Load(attDir + filename)
+                imBox.Load(Path.GetFullPath(attDir + filename))
             End If
             Return imBox.Image
         Catch ex As Exception
@@ -265,7 +267,8 @@ Public Class CacheListForm
     End Function
     Private Function GetYesNoImage(ByVal value As Boolean) As Image
 
-        Dim imBox As New PictureBox, filename As String, attDir As String
+        ' Under Mono, setting ImageLocation starts an asynchronous load unless WaitOnLoad is set.
+        Dim imBox As New PictureBox With {.WaitOnLoad = True}, filename As String, attDir As String
 
         If value = True Then
             filename = "23.png"
@@ -282,9 +285,9 @@ Public Class CacheListForm
             If Not System.IO.File.Exists(attDir + filename) Then
                 imBox.ImageLocation = "http://www.geocaching.com/images/logtypes/" + filename
                 imBox.Load()
-                imBox.Image.Save(attDir + filename)
+                imBox.Image.Save(Path.GetFullPath(attDir + filename))
             Else
-                imBox.Load(attDir + filename)
+                imBox.Load(Path.GetFullPath(attDir + filename))
             End If
             Return imBox.Image
         Catch ex As Exception

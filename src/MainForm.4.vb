@@ -181,7 +181,7 @@ Partial Public Class MainForm
 					' The attribute picture is 200×320 and is redrawn on every run, replacing the
 					' old one.
 					With PaintAttributesImage(tmpC0.attributes, 200, 320)
-						.Save(attributeImagePath, Imaging.ImageFormat.Jpeg)
+						.Save(Path.GetFullPath(attributeImagePath), Imaging.ImageFormat.Jpeg)
 						.Dispose()
 					End With
 				End If
@@ -288,7 +288,7 @@ Partial Public Class MainForm
 									DownloadImage.Image.RotateFlip(RotateFlipType.Rotate270FlipNone)
 								End If
 								Try
-									DownloadImage.Image.Save(picName, Imaging.ImageFormat.Jpeg)
+									DownloadImage.Image.Save(Path.GetFullPath(picName), Imaging.ImageFormat.Jpeg)
 									DownloadImage.Image.Dispose()
 									lCou2 = lCou2 + 1
 									UpdateData.boxText2 = Trim(Str(lCou2)) & " " & My.Resources.Message1010

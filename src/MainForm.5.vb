@@ -107,7 +107,8 @@ Partial Public Class MainForm
     Private Function GetImageOfAttribute(ByVal id As Integer, ByVal enabled As Boolean) As Image
         Dim stringFilename As String
         Dim cache_attributes(67) As String
-        Dim pic As New PictureBox
+        ' Under Mono, setting ImageLocation starts an asynchronous load unless WaitOnLoad is set.
+        Dim pic As New PictureBox With {.WaitOnLoad = True}
         Dim ipath As String
 
         'Attribut Cache Icons
@@ -198,9 +199,9 @@ Partial Public Class MainForm
             If Not File.Exists(ipath + stringFilename) Then
                 pic.ImageLocation = "http://www.geocaching.com/images/attributes/" + stringFilename
                 pic.Load()
-                pic.Image.Save(ipath + stringFilename)
+                pic.Image.Save(Path.GetFullPath(ipath + stringFilename))
             Else
-                pic.Load(ipath + stringFilename)
+                pic.Load(Path.GetFullPath(ipath + stringFilename))
             End If
 
             Return pic.Image

@@ -1,0 +1,31 @@
+#!/usr/bin/env bash
+# Runs the command it is given with the stand-ins in place (see README):
+# - a local CA and a certificate for the HTTPS hosts the program calls, made once in stubs/.state
+#   and trusted for Mono with cert-sync;
+# - the stand-in server (stubs/Server) on 127.0.0.1:$IXVONIA_PORT, which the program reaches
+#   through http_proxy;
+# - MONO_IOMAP=all, so that the program's "\" paths work.
+set -euo pipefail
+here=$(cd "$(dirname "$0")" && pwd)
+state=$here/.state
+port=${IXVONIA_PORT:-8479}
+mkdir -p "$state"
+if [ ! -f "$state/server.pfx" ]; then
+  openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=IxvoNia stand-in CA" \
+    -keyout "$state/ca.key" -out "$state/ca.crt" 2>/dev/null
+  openssl req -newkey rsa:2048 -nodes -subj "/CN=www.geocaching.com" \
+    -keyout "$state/server.key" -out "$state/server.csr" 2>/dev/null
+  printf 'subjectAltName=DNS:www.geocaching.com,DNS:api.groundspeak.com\nextendedKeyUsage=serverAuth\n' > "$state/ext"
+  openssl x509 -req -days 3650 -in "$state/server.csr" -CA "$state/ca.crt" -CAkey "$state/ca.key" \
+    -CAcreateserial -extfile "$state/ext" -out "$state/server.crt" 2>/dev/null
+  openssl pkcs12 -export -legacy -passout pass: -in "$state/server.crt" -inkey "$state/server.key" \
+    -out "$state/server.pfx"
+fi
+cert-sync --quiet --user "$state/ca.crt"
+dotnet build "$here/Server" -nologo -v q > "$state/build.log"
+mono "$here/Server/bin/Debug/net48/Server.exe" "$port" "$here/data" "$state/server.pfx" > "$state/server.log" 2>&1 &
+server=$!
+trap 'kill $server' EXIT
+until (echo > "/dev/tcp/127.0.0.1/$port") 2>/dev/null; do sleep 0.2; done
+export http_proxy=http://127.0.0.1:$port MONO_IOMAP=all
+"$@"
