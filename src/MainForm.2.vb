@@ -438,7 +438,8 @@ Partial Public Class MainForm
         ' Garmin I-Verz. öffnen (am PC)
         Dim dirStr As String = GetGarminImageDirectory()
         ' Explorer is opened only when a directory was found.
-        If dirStr <> "" Then Process.Start("explorer.exe", dirStr)
+        ' GetFullPath gives the "\" path in this system's form; Mono reads a "\" in arguments as an escape.
+        If dirStr <> "" Then Process.Start("explorer.exe", Path.GetFullPath(dirStr))
     End Sub
 
     Private Sub AusgabeverzeichnisAnzeigenToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AusgabeverzeichnisAnzeigenToolStripMenuItem.Click

@@ -27,7 +27,7 @@ Partial Public Class MainForm
                 Application.DoEvents()
 
                 ' When a zip was loaded, the GPX is unpacked before it is copied.
-                If zipfile <> "" Then UnzipGPXFile(gpxFile)
+                If zipfile <> "" Then UnzipGPXFile(zipfile)
                 Try
                     ' An existing GPX file of the same name on the device is overwritten.
                     File.Copy(gpxFile, garminDir + "\" + System.IO.Path.GetFileName(gpxFile), True)

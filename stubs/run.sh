@@ -4,7 +4,9 @@
 #   and trusted for Mono with cert-sync;
 # - the stand-in server (stubs/Server) on 127.0.0.1:$IXVONIA_PORT, which the program reaches
 #   through http_proxy;
-# - MONO_IOMAP=all, so that the program's "\" paths work.
+# - MONO_IOMAP=all, so that the program's "\" paths work; explorer.exe (stubs/bin) on PATH;
+# - the Garmin device at /garmin (stubs/device) and MysteryTracker (stubs/MysteryTracker),
+#   installed once.
 set -euo pipefail
 here=$(cd "$(dirname "$0")" && pwd)
 state=$here/.state
@@ -22,10 +24,12 @@ if [ ! -f "$state/server.pfx" ]; then
     -out "$state/server.pfx"
 fi
 cert-sync --quiet --user "$state/ca.crt"
-dotnet build "$here/Server" -nologo -v q > "$state/build.log"
+for stub in Server MysteryTracker; do dotnet build "$here/$stub" -nologo -v q >> "$state/build.log"; done
+[ -d /garmin ] || { mkdir -p /garmin/GeocachePhotos /garmin/GGZ /garmin/GPX && cp "$here"/device/*.xml /garmin/; }
+mono "$here/MysteryTracker/bin/Debug/net48/MysteryTracker.exe" /install
 mono "$here/Server/bin/Debug/net48/Server.exe" "$port" "$here/data" "$state/server.pfx" > "$state/server.log" 2>&1 &
 server=$!
 trap 'kill $server' EXIT
 until (echo > "/dev/tcp/127.0.0.1/$port") 2>/dev/null; do sleep 0.2; done
-export http_proxy=http://127.0.0.1:$port MONO_IOMAP=all
+export http_proxy=http://127.0.0.1:$port MONO_IOMAP=all PATH=$here/bin:$PATH
 "$@"

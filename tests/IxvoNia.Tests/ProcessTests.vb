@@ -124,4 +124,12 @@ Public Class ProcessTests
         Assert.Contains("Remaining Requests: " & (before - 1), Messages(1))
         Assert.Equal(rpl(My.Resources.Message1006, "2.2.0.0"), Messages(2))
     End Sub
+
+    <Fact>
+    Public Sub Geotagging_MovesLatitudeTowardEquatorByOffset()
+        Prepare("AddCoordinates", "1", "OffsetMode", "2")
+        WithMainForm(Sub(f) RunProcessing(f))
+        Dim exiftool As Process = Process.Start(New ProcessStartInfo("exiftool", "-n -s3 -GPSLatitude -GPSLatitudeRef -GPSLongitude """ & Path.Combine(Work, "sample", "GC1A2B_Spoiler.jpg") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Assert.Equal({"48.136954", "N", "11.576124"}, exiftool.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries))
+    End Sub
 End Class

@@ -101,4 +101,32 @@ Module UI
     Public Sub Answer(Of T As Form)(ByVal act As Action(Of T))
         Answer(Function(f) TypeOf f Is T, Sub(f) act(f))
     End Sub
+
+    ''' <summary>Answers the next folder dialog with OK, taking the folder the program preset.</summary>
+    Public Sub AnswerFolderDialog()
+        Answer(Function(f) f.GetType().Name = "DialogForm", Sub(f) CType(f.AcceptButton, Button).PerformClick())
+    End Sub
+
+    ''' <summary>Puts the Garmin stand-in at /garmin (the drive is "/"), or takes it away.</summary>
+    Public Sub Device(ByVal present As Boolean)
+        If Directory.Exists("/garmin") Then Directory.Delete("/garmin", True)
+        If present Then
+            For Each folder As String In {"GeocachePhotos", "GGZ", "GPX"}
+                Directory.CreateDirectory("/garmin/" & folder)
+            Next
+            For Each xml As String In Directory.GetFiles(Path.Combine(SampleData, "../device"))
+                File.Copy(xml, "/garmin/" & Path.GetFileName(xml))
+            Next
+        End If
+    End Sub
+
+    ''' <summary>Pumps messages until the condition holds or the seconds are over.</summary>
+    Public Function WaitFor(ByVal condition As Func(Of Boolean), ByVal seconds As Integer) As Boolean
+        Dim until As Date = Now.AddSeconds(seconds)
+        Do Until condition() OrElse Now > until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Return condition()
+    End Function
 End Module
