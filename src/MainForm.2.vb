@@ -81,9 +81,9 @@ Partial Public Class MainForm
         BilderMitAttributenErzeugenToolStripMenuItem.Checked = (createAttributes = 1)
         deviceAnalyze = Val(GetSetting("GarminDownloadHandler", "Settings", "DeviceAnalyze", "1"))
         GeräteeigenschaftenAuslesenToolStripMenuItem.Checked = (deviceAnalyze = 1)
-        ' The analyzer thread is started here on every launch. FormClosing aborts it if it is
-        ' still running.
-        deviceAnlayzerThread.Start()
+        ' The analyzer thread is started by the first load only; a Thread starts once, and a reset
+        ' loads again. FormClosing aborts it if it is still running.
+        If deviceAnlayzerThread.ThreadState = Threading.ThreadState.Unstarted Then deviceAnlayzerThread.Start()
 
         garminDir = Val(GetSetting("GarminDownloadHandler", "Settings", "GarminDirectory", "0"))
         GarminZielverzeichnis0.Checked = (garminDir = 0)

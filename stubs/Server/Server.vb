@@ -158,10 +158,10 @@ Module Server
         Return """" & text.Replace("\", "\\").Replace("""", "\""") & """"
     End Function
 
-    ''' <summary>A small blank picture in the format the path's extension names.</summary>
+    ''' <summary>A small blank picture, its colour taken from the path, in the format the extension names.</summary>
     Private Function Placeholder(ByVal path As String) As Byte()
         Using picture As New Bitmap(16, 16), buffer As New MemoryStream
-            Graphics.FromImage(picture).Clear(Color.LightGray)
+            Graphics.FromImage(picture).Clear(Color.FromArgb(255, Color.FromArgb(path.GetHashCode())))
             picture.Save(buffer, If(path.EndsWith(".png"), ImageFormat.Png, ImageFormat.Gif))
             Return buffer.ToArray()
         End Using

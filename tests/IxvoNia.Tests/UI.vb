@@ -68,6 +68,10 @@ Module UI
     ''' <summary>Clicks Button1 and waits, pumping messages, until the processing thread ends.</summary>
     Public Sub RunProcessing(ByVal form As MainForm)
         form.Button1.PerformClick()
+        WaitForProcessing(form)
+    End Sub
+
+    Public Sub WaitForProcessing(ByVal form As MainForm)
         Dim worker As Threading.Thread = GetType(MainForm).GetField("thread", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)
         Dim until As Date = Now.AddSeconds(120)
         Do While worker.IsAlive AndAlso Now < until
@@ -102,9 +106,13 @@ Module UI
         Answer(Function(f) TypeOf f Is T, Sub(f) act(f))
     End Sub
 
-    ''' <summary>Answers the next folder dialog with OK, taking the folder the program preset.</summary>
-    Public Sub AnswerFolderDialog()
-        Answer(Function(f) f.GetType().Name = "DialogForm", Sub(f) CType(f.AcceptButton, Button).PerformClick())
+    ''' <summary>Answers the next file or folder dialog: lets the test fill it in, then accepts it.</summary>
+    Public Sub AnswerDialog(Optional ByVal fillIn As Action(Of CommonDialog) = Nothing)
+        Answer(Function(f) f.GetType().Name = "DialogForm",
+               Sub(f)
+                   If fillIn IsNot Nothing Then fillIn(f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
+                   CType(f.AcceptButton, Button).PerformClick()
+               End Sub)
     End Sub
 
     ''' <summary>Puts the Garmin stand-in at /garmin (the drive is "/"), or takes it away.</summary>
