@@ -13,7 +13,7 @@ state=$here/.state
 port=${IXVONIA_PORT:-8479}
 mkdir -p "$state"
 if [ ! -f "$state/server.pfx" ]; then
-  openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=IxvoNia stand-in CA" \
+  openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=IxvoNia stand-in CA $(date +%s%N)" \
     -keyout "$state/ca.key" -out "$state/ca.crt" 2>/dev/null
   openssl req -newkey rsa:2048 -nodes -subj "/CN=www.geocaching.com" \
     -keyout "$state/server.key" -out "$state/server.csr" 2>/dev/null
