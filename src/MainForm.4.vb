@@ -180,6 +180,7 @@ Partial Public Class MainForm
 					End If
 					' The attribute picture is 200×320 and is redrawn on every run, replacing the
 					' old one.
+					' GetFullPath gives GDI+ the "\" path in this system's form.
 					With PaintAttributesImage(tmpC0.attributes, 200, 320)
 						.Save(Path.GetFullPath(attributeImagePath), Imaging.ImageFormat.Jpeg)
 						.Dispose()

@@ -222,6 +222,7 @@ Public Class MainWindowTests
                                                       Assert.Equal({False, True, False, False}, rows.Cast(Of DataGridViewRow).Select(Function(r) r.Visible))
                                                       l.TextBox1.Text = "gc5e"
                                                       Assert.Equal({False, False, True, False}, rows.Cast(Of DataGridViewRow).Select(Function(r) r.Visible))
+                                                      l.Left = 33
                                                       l.Width = 700
                                                       l.GC_Owner.Width = 150
                                                       Raise(l, "OnKeyDown", New KeyEventArgs(Keys.Escape))
@@ -230,7 +231,7 @@ Public Class MainWindowTests
                          Dim width As Integer
                          Answer(Of CacheListForm)(Sub(l)
                                                       width = l.GC_Owner.Width
-                                                      Assert.Equal(700, l.Width)
+                                                      Assert.Equal({33, 700}, {l.Left, l.Width})
                                                       l.Close()
                                                   End Sub)
                          f.GPXInhaltAnzeigenToolStripMenuItem.PerformClick()
