@@ -3,11 +3,7 @@ Public Class DeviceTests
     Private ReadOnly outDir As String = Path.Combine(Work, "sample")
 
     Private Sub Prepare(ParamArray settings() As String)
-        FreshSettings()
-        SaveSetting(registryApp, "Settings", "GPXFile", SampleGpx)
-        For i As Integer = 0 To settings.Length - 1 Step 2
-            SaveSetting(registryApp, "Settings", settings(i), settings(i + 1))
-        Next
+        FreshSettings({"GPXFile", SampleGpx}.Concat(settings).ToArray())
         Directory.CreateDirectory(outDir)
         For Each name As String In {"GC12AB_photo.jpg", "GC12AB_Spoiler Karte.jpg", "ab_x.jpg"}
             File.WriteAllText(Path.Combine(outDir, name), name)

@@ -60,10 +60,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub Cancel_StopsAfterCurrentCache_AndClosingIsRefusedMeanwhile()
-        FreshSettings()
-        SaveSetting(registryApp, "Settings", "GPXFile", SampleGpx)
-        SaveSetting(registryApp, "Settings", "LoginWWW", "2")
-        SaveSetting(registryApp, "Settings", "Delay", "1")
+        FreshSettings("GPXFile", SampleGpx, "LoginWWW", "2", "Delay", "1")
         WithMainForm(Sub(f)
                          f.Button1.PerformClick()
                          Assert.True(WaitFor(Function() File.Exists(Path.Combine(Work, "sample", "GC1A2B_Spoiler.jpg")), 30))
@@ -145,8 +142,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub ImageSizeDialog_ShowsSavedLimits_SavesOnOkOnly()
-        FreshSettings()
-        SaveSetting(registryApp, "Settings", "SpoilerSizeX", "300")
+        FreshSettings("SpoilerSizeX", "300")
         WithMainForm(Sub(f)
                          Answer(Of ImageSizeDialog)(Sub(d)
                                                         Assert.Equal(300D, d.NumericUpDown1.Value)
@@ -172,10 +168,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub Reset_BringsBackDefaults_AndWindowStays()
-        FreshSettings()
-        SaveSetting(registryApp, "Settings", "CleanupImages", "0")
-        SaveSetting(registryApp, "Settings", "GetAllFiles", "1")
-        SaveSetting(registryApp, "Settings", "GPXFile", SampleGpx)
+        FreshSettings("CleanupImages", "0", "GetAllFiles", "1", "GPXFile", SampleGpx)
         WithMainForm(Sub(f)
                          Assert.False(f.CleanupImagesToolStripMenuItem.Checked)
                          Reply = DialogResult.Yes

@@ -3,12 +3,7 @@ Imports System.Drawing
 ''' <summary>Job 4, processing the sample GPX through the stand-in server, and the login modes.</summary>
 Public Class ProcessTests
     Private Sub Prepare(ParamArray settings() As String)
-        FreshSettings()
-        SaveSetting(registryApp, "Settings", "GPXFile", SampleGpx)
-        SaveSetting(registryApp, "Settings", "LoginWWW", "2")
-        For i As Integer = 0 To settings.Length - 1 Step 2
-            SaveSetting(registryApp, "Settings", settings(i), settings(i + 1))
-        Next
+        FreshSettings({"GPXFile", SampleGpx, "LoginWWW", "2"}.Concat(settings).ToArray())
     End Sub
 
     Private Function SizeOf(ByVal name As String) As Size

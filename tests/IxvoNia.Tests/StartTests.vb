@@ -19,11 +19,9 @@ Public Class StartTests
 
     <Fact>
     Public Sub Load_RestoresSettings_AndCommandLineFileWins()
-        FreshSettings()
         Dim saved As String = Path.Combine(Work, "saved.gpx")
+        FreshSettings("GPXFile", saved, "CleanupImages", "0")
         File.WriteAllText(saved, "<gpx/>")
-        SaveSetting(registryApp, "Settings", "GPXFile", saved)
-        SaveSetting(registryApp, "Settings", "CleanupImages", "0")
         WithMainForm(Sub(f)
                          Assert.Equal(saved, f.Label3.Text)
                          Assert.Equal(Work & "\saved\", f.Label4.Text)
@@ -43,14 +41,10 @@ Public Class StartTests
 
     <Fact>
     Public Sub StartOptions_ProcessThenCopy()
-        FreshSettings()
-        Device(True)
         Dim own As String = Path.Combine(Work, "eigen")
+        FreshSettings("LoginWWW", "2", "DeviceAnalyze", "0", "GarminPath", "/garmin", "OwnImagePath", own)
+        Device(True)
         Directory.CreateDirectory(own)
-        SaveSetting(registryApp, "Settings", "LoginWWW", "2")
-        SaveSetting(registryApp, "Settings", "DeviceAnalyze", "0")
-        SaveSetting(registryApp, "Settings", "GarminPath", "/garmin")
-        SaveSetting(registryApp, "Settings", "OwnImagePath", own)
         Assert.True(RunProgramUntil("OwnImagePath", """" & SampleGpx & """ /start1", Function() File.Exists("/garmin/GeocachePhotos/B/2/GC1A2B/Spoiler.jpg")), "/start1 did not copy to the device")
 
         SaveSetting(registryApp, "Settings", "AddCoordinates", "1")

@@ -16,10 +16,11 @@ Module UI
     Public Reply As DialogResult = DialogResult.OK
 
     ''' <summary>
-    ''' Deletes the program's saved settings and makes an empty work folder. Under dotnet test the
-    ''' program's own folder is the test host's, so the helpers it expects there are put there.
+    ''' Deletes the program's saved settings, makes an empty work folder and saves the given name and
+    ''' value pairs. Under dotnet test the program's own folder is the test host's, so the helpers it
+    ''' expects there are put there.
     ''' </summary>
-    Public Sub FreshSettings()
+    Public Sub FreshSettings(ParamArray ByVal settings() As String)
         Dim programDir As String = Path.GetDirectoryName(Application.ExecutablePath)
         For Each helper As String In {"GC_GetCookie.exe", "exiftool.exe"}
             If Not File.Exists(Path.Combine(programDir, helper)) Then File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, helper), Path.Combine(programDir, helper))
@@ -31,6 +32,9 @@ Module UI
         If Directory.Exists(Work) Then Directory.Delete(Work, True)
         Directory.CreateDirectory(Work)
         SaveSetting(registryApp, "Settings", "OutputPath", Work)
+        For i As Integer = 0 To settings.Length - 1 Step 2
+            SaveSetting(registryApp, "Settings", settings(i), settings(i + 1))
+        Next
     End Sub
 
     ''' <summary>Shows the main window as the program does (My.Forms), runs the test, closes it.</summary>
