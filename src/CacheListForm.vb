@@ -120,7 +120,8 @@ Public Class CacheListForm
                     ' Files named after the cache code plus "_" are counted as images, except
                     ' code_Attributes.jpg, which sets found. Example: GC1_Attributes.jpg and
                     ' GC1_1.jpg give count 1 and found True.
-                    Dim files() As String = Directory.GetFiles(Me.outDir, row.Cells(1).Value + "_*")
+                    ' A GPX that was not processed yet has no output folder, and so no files.
+                    Dim files() As String = If(Directory.Exists(Me.outDir), Directory.GetFiles(Me.outDir, row.Cells(1).Value + "_*"), New String() {})
                     numImages = 0
                     For Each attachement As String In files
                         If Path.GetFileName(attachement) <> row.Cells(1).Value + "_Attributes.jpg" Then

@@ -321,7 +321,8 @@ Partial Public Class MainForm
             If mysteryTrackerFile <> "" Then
                 If copyMisteryTrackerFile Then
                     'Kopiere Lösungskoordinaten
-                    zielDir = GetSetting("GarminDownloadHandler", "Settings", "GarminPath", "") + "\GPX\"
+                    ' The device's GPX folder lies beside GeocachePhotos (imageDir) in both modes.
+                    zielDir = imageDir + "..\GPX\"
                     ' Dir returns one leftover "<gpxname>_Solved_*.gpx" per call. The loop deletes
                     ' them until none are left, and it stops at the first delete that fails so it
                     ' cannot spin on the same file.

@@ -7,8 +7,9 @@ Public Class SpoilerTextDialog
     End Sub
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        ' Lines are joined with vbCrLf, the separator SplitSpoilerTexte splits on.
-        SaveSetting(registryApp, "Settings", "SpoilerText", Join(TextBox1.Lines, vbCrLf))
+        ' Lines are joined with vbCrLf, the separator SplitSpoilerTexte splits on. Join of no lines
+        ' gives Nothing, which SaveSetting refuses, so an empty box saves an empty text.
+        SaveSetting(registryApp, "Settings", "SpoilerText", If(Join(TextBox1.Lines, vbCrLf), ""))
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub

@@ -25,6 +25,8 @@ if [ ! -f "$state/server.pfx" ]; then
 fi
 cert-sync --quiet --user "$state/ca.crt"
 for stub in Server MysteryTracker; do dotnet build "$here/$stub" -nologo -v q >> "$state/build.log"; done
+# NuGet packages are fetched now, before http_proxy points every HTTP client at the stand-in.
+dotnet restore "$here/../tests/IxvoNia.Tests" -v q >> "$state/build.log"
 [ -d /garmin ] || { mkdir -p /garmin/GeocachePhotos /garmin/GGZ /garmin/GPX && cp "$here"/device/*.xml /garmin/; }
 mono "$here/MysteryTracker/bin/Debug/net48/MysteryTracker.exe" /install
 mono "$here/Server/bin/Debug/net48/Server.exe" "$port" "$here/data" "$state/server.pfx" > "$state/server.log" 2>&1 &

@@ -40,7 +40,18 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub MysteryTracker_SolvedFileLandsInSavedDeviceRoot_WithoutAnalysis()
+    Public Sub MysteryTracker_SolvedFileLandsInDeviceGpxFolder_WithAndWithoutAnalysis()
+        ' With device analysis (the default) the GPX folder is found beside the device's image folder.
+        Device(True)
+        Prepare()
+        WithMainForm(Sub(f)
+                         Assert.True(WaitFor(Function() f.Button2.Enabled, 5), "device not found")
+                         f.MysteryTrackerToolStripMenuItem.PerformClick()
+                         f.Button2.PerformClick()
+                     End Sub)
+        Assert.Matches("/sample_Solved_\d{14}\.gpx$", Directory.GetFiles("/garmin/GPX").Single())
+        Assert.Equal(My.Resources.Message1041, Messages.Last())
+
         Device(True)
         Prepare("DeviceAnalyze", "0", "GarminPath", "/garmin")
         File.WriteAllText("/garmin/GPX/sample_Solved_alt.gpx", "")
@@ -88,12 +99,15 @@ Public Class DeviceTests
     Public Sub ShowFolders_HandFolderToFileManager()
         Device(True)
         Prepare()
-        ' A recording file manager in front of the stand-in on PATH.
+        ' A recording file manager in front of the stand-in that stubs/run.sh put on PATH: it hands
+        ' the folder on to the stand-in, keeps what that prints, then records the folder.
         Dim bin As String = Path.Combine(Work, "bin")
-        Directory.CreateDirectory(bin)
-        File.WriteAllText(Path.Combine(bin, "explorer.exe"), "#!/bin/sh" & vbLf & "echo ""$*"" >> """ & bin & "/shown""" & vbLf)
-        Process.Start("chmod", "+x """ & bin & "/explorer.exe""").WaitForExit()
         Dim pathBefore As String = Environment.GetEnvironmentVariable("PATH")
+        Directory.CreateDirectory(bin)
+        File.WriteAllText(Path.Combine(bin, "explorer.exe"), "#!/bin/sh" & vbLf &
+                          "PATH=""" & pathBefore & """ explorer.exe ""$@"" >> """ & bin & "/printed""" & vbLf &
+                          "echo ""$*"" >> """ & bin & "/shown""" & vbLf)
+        Process.Start("chmod", "+x """ & bin & "/explorer.exe""").WaitForExit()
         Environment.SetEnvironmentVariable("PATH", bin & ":" & pathBefore)
         Try
             WithMainForm(Sub(f)
@@ -107,6 +121,7 @@ Public Class DeviceTests
             Environment.SetEnvironmentVariable("PATH", pathBefore)
         End Try
         Assert.Equal({Work, "/garmin/GeocachePhotos/"}, File.ReadAllLines(bin & "/shown"))
+        Assert.Equal({Work & ":", "bin", "sample", "/garmin/GeocachePhotos/:"}, File.ReadAllLines(bin & "/printed"))
     End Sub
 
     <Fact>

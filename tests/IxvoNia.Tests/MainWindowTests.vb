@@ -194,13 +194,25 @@ Public Class MainWindowTests
     <Fact>
     Public Sub ContentList_RowsFilterEscape_AndRememberedLayout()
         FreshSettings()
+        SaveSetting(registryApp, "Settings", "GPXFile", SampleGpx)
+        ' Not processed yet: no output folder, every cache still listed, without image counts.
+        WithMainForm(Sub(f)
+                         Answer(Of CacheListForm)(Sub(l)
+                                                      Try
+                                                          Assert.True(WaitFor(Function() l.DataGridView1.Rows.Count = 4, 20))
+                                                          Assert.All(l.DataGridView1.Rows.Cast(Of DataGridViewRow), Sub(r) Assert.Null(r.Cells(6).Value))
+                                                      Finally
+                                                          l.Close()
+                                                      End Try
+                                                  End Sub)
+                         f.GPXInhaltAnzeigenToolStripMenuItem.PerformClick()
+                     End Sub)
         Dim outDir As String = Path.Combine(Work, "sample")
         Directory.CreateDirectory(outDir)
         For Each name As String In {"GC1A2B_Spoiler.jpg", "GC1A2B_Karte.jpg", "GC1A2B_Attributes.jpg"}
             File.WriteAllText(Path.Combine(outDir, name), "")
         Next
         File.WriteAllText(Path.Combine(outDir, "cachelist.dat"), "GC3C4D" & vbCrLf)
-        SaveSetting(registryApp, "Settings", "GPXFile", SampleGpx)
         WithMainForm(Sub(f)
                          Answer(Of CacheListForm)(Sub(l)
                                                       Assert.True(WaitFor(Function() l.DataGridView1.Rows.Count = 4, 20))

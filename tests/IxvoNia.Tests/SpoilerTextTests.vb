@@ -21,6 +21,22 @@ Public Class SpoilerTextTests
                          f.SpoilertexteFestlegenToolStripMenuItem.PerformClick()
                          Assert.Equal("Karte" & vbCrLf & "-Logo", GetSetting(registryApp, "Settings", "SpoilerText"))
                          Assert.False(f.isSpoilerImage("Hint"))
+
+                         ' An empty list is saved as an empty text; the next start brings the defaults back.
+                         Answer(Of SpoilerTextDialog)(Sub(d)
+                                                          d.TextBox1.Text = ""
+                                                          d.OK_Button.PerformClick()
+                                                      End Sub)
+                         f.SpoilertexteFestlegenToolStripMenuItem.PerformClick()
+                         Assert.Equal("", GetSetting(registryApp, "Settings", "SpoilerText", "-"))
+                         Assert.True(f.Visible)
+                     End Sub)
+        WithMainForm(Sub(f)
+                         Answer(Of SpoilerTextDialog)(Sub(d)
+                                                          Assert.StartsWith("Spoiler" & vbCrLf & "Hilfe", d.TextBox1.Text)
+                                                          d.Cancel_Button.PerformClick()
+                                                      End Sub)
+                         f.SpoilertexteFestlegenToolStripMenuItem.PerformClick()
                      End Sub)
     End Sub
 End Class
