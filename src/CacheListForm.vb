@@ -66,8 +66,8 @@ Public Class CacheListForm
     End Sub
 
     Private Sub DataGridView1_CellMouseDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles DataGridView1.CellMouseDoubleClick
-        ' Column 1 holds the cache code that is appended to the URL.
-        System.Diagnostics.Process.Start("http://coord.info/" + DataGridView1.SelectedRows(0).Cells(1).Value)
+        ' Column 1 holds the cache code that is appended to the URL. A header (row -1) opens nothing.
+        If e.RowIndex >= 0 Then System.Diagnostics.Process.Start("http://coord.info/" + DataGridView1.SelectedRows(0).Cells(1).Value)
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer1.Tick
@@ -134,9 +134,9 @@ Public Class CacheListForm
                         row.Cells(6).Value = numImages.ToString
                     End If
                     row.Cells(7).Value = GetYesNoImage(found)
-                    ' The cache counts as read when its code appears anywhere in the list file's
-                    ' text. Option Compare Text makes the match case-insensitive.
-                    row.Cells(8).Value = GetYesNoImage(InStr(cacheReadedList, row.Cells(1).Value) > 0)
+                    ' The cache counts as read when its code is a whole line of the list file.
+                    ' Option Compare Text makes the match case-insensitive.
+                    row.Cells(8).Value = GetYesNoImage(InStr(vbCrLf & cacheReadedList, vbCrLf & row.Cells(1).Value & vbCrLf) > 0)
                     inWpt = False
                     DataGridView1.Rows.Add(row)
                     counter = counter + 1
@@ -173,10 +173,10 @@ Public Class CacheListForm
                 End If
             End While
 
-            reader.Close()
-
         Catch ex As Exception
-
+            MsgBox(rpl(My.Resources.Message1035, ex.Message), MsgBoxStyle.Exclamation)
+        Finally
+            reader.Close()
         End Try
 
         Me.Cursor = Cursors.Arrow

@@ -272,7 +272,7 @@ Partial Public Class MainForm
         ' "No images" is only applied after confirmation. On Cancel the previous value is
         ' kept.
         If sender.Equals(KeineBilderToolStripMenuItem) Then
-            If MsgBox(My.Resources.Message1045, MsgBoxStyle.Question + MsgBoxStyle.OkCancel + MsgBoxStyle.Critical) = MsgBoxResult.Ok _
+            If MsgBox(My.Resources.Message1045, MsgBoxStyle.Question + MsgBoxStyle.OkCancel) = MsgBoxResult.Ok _
                 Then getAllFiles = 2
         End If
         ' Check marks are rebuilt from getAllFiles, which restores the previous marks after a

@@ -116,9 +116,11 @@ Partial Public Class MainForm
     Private Sub AufToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AufToolStripMenuItem.Click
         Dim prog As String = ""
         Dim dat As String = ""
+        Dim online As Version = Nothing
 
         CheckOnlineVersion(prog, dat)
-        If prog > Application.ProductVersion Then
+        ' Compared part by part as numbers, so 2.10 is newer than 2.9.
+        If Version.TryParse(prog, online) AndAlso online > New Version(Application.ProductVersion) Then
             If MsgBox(rpl(My.Resources.Message1006, prog, "", "", "", ""), MsgBoxStyle.Information Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 System.Diagnostics.Process.Start("http://www.geotools.example/spoilertool/" & dat)
             End If
@@ -152,6 +154,7 @@ Partial Public Class MainForm
                 cookieProcess.StartInfo.Arguments = "https://www.geocaching.com/account/login"
                 cookieProcess.Start()
                 cookieProcess.WaitForExit()
+                cookieProcess.Close()
                 useCookie = GetSetting("GarminDownloadHandler", "Settings", "LastCookie", "")
             End If
             Me.Enabled = True
@@ -303,6 +306,9 @@ Partial Public Class MainForm
                         If Not File.Exists(zielPath) Or (File.Exists(zielPath) AndAlso (New FileInfo(zielPath).Length <> New FileInfo(fileArray(i)).Length)) Then FileCopy(fileArray(i), zielPath)
                     Catch ex As Exception
                         MsgBox(rpl(My.Resources.Message1011, fileName, ex.Message, "", "", ""), MsgBoxStyle.Exclamation)
+                        eArgs.boxText4 = My.Resources.Message1026
+                        eArgs.GUIEnabled = True
+                        UpdateStatus(Me, eArgs)
                         Exit Sub
                     End Try
                     counter += 1
@@ -337,11 +343,11 @@ Partial Public Class MainForm
                     Loop
 
                     Try
-                        ' File.Copy runs without overwrite. Any failure is dropped silently and
-                        ' only success shows a message.
+                        ' File.Copy runs without overwrite. A failure is shown as a copy error.
                         File.Copy(mysteryTrackerFile, zielDir + System.IO.Path.GetFileName(mysteryTrackerFile))
                         MsgBox(My.Resources.Message1041, MsgBoxStyle.Information)
                     Catch ex As Exception
+                        MsgBox(rpl(My.Resources.Message1011, mysteryTrackerFile, ex.Message, "", "", ""), MsgBoxStyle.Exclamation)
                     End Try
                 End If
             End If
@@ -388,6 +394,9 @@ Partial Public Class MainForm
                     If Not File.Exists(zielPath) Then FileCopy(fileArray(i), zielPath)
                 Catch ex As Exception
                     MsgBox(rpl(My.Resources.Message1011, fileName, ex.Message, "", "", ""), MsgBoxStyle.Exclamation)
+                    eArgs.boxText4 = My.Resources.Message1026
+                    eArgs.GUIEnabled = True
+                    UpdateStatus(Me, eArgs)
                     Exit Sub
                 End Try
                 counter += 1

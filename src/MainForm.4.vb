@@ -125,16 +125,20 @@ Partial Public Class MainForm
 					tmpC0.attributes.Add(New Attribute(CInt(Int(xReader.GetAttribute("id"))), xReader.GetAttribute("inc") = "1"))
 				End If
 			Loop
-			xReader.Close()
 		Catch ex As Exception
 			If showError Then
 				MsgBox(rpl(My.Resources.Message1035, ex.Message), MsgBoxStyle.Exclamation)
 			End If
+			' A list read only in part ends the run as cancelled, before cleanup could delete the
+			' images of the caches that were not read.
+			cancelFlag = True
+		Finally
+			xReader.Close()
 		End Try
 		UpdateData.boxText1 = Trim(Str(gpxWPT.Count)) & " " & My.Resources.Message1021
 		UpdateData.progressMax = gpxWPT.Count
 		UpdateStatus(Me, UpdateData)
-		If cleanupImg = 1 Then
+		If cleanupImg = 1 And Not cancelFlag Then
 			UpdateData.boxText2 = My.Resources.Message1022
 			UpdateStatus(Me, UpdateData)
 			fileName = Directory.GetFiles(outputDir, "*.jpg")
@@ -188,47 +192,48 @@ Partial Public Class MainForm
 				End If
 			End If
 			'############################################################################################
-			If getAllFiles <> 2 AndAlso Not (selMode = 2 And InStr(cacheList, tmpC0.id, CompareMethod.Text) > 0) Then
-				If InStr(cacheList, tmpC0.id, CompareMethod.Text) = 0 Then
+			' cacheList holds one id a line, so an id counts as listed only as a whole line.
+			If getAllFiles <> 2 AndAlso Not (selMode = 2 And InStr(vbCrLf & cacheList, vbCrLf & tmpC0.id & vbCrLf, CompareMethod.Text) > 0) Then
+				If InStr(vbCrLf & cacheList, vbCrLf & tmpC0.id & vbCrLf, CompareMethod.Text) = 0 Then
 					cacheList = cacheList & tmpC0.id & vbCrLf
 				End If
 				'##########################################################################################
 				If Not (selMode = 1 And CacheHasImages(outputDir, tmpC0.id)) Then
 					urlLst = urlLst + IIf(urlLst <> "", ",", "") + tmpC0.id
 					urlCntr += 1
-					' Ids go to the web service in batches of up to 50. The batch is also sent at
-					' the last cache so a partial batch is not left over.
-					If urlCntr >= 50 Or filesDir = gpxWPT.Count Then
-						Dim wsData() As WS_Geocache = WebService.GetGeocacheLiveData(urlLst, useCookie)
-						If wsData IsNot Nothing Then
-							For Each tmpCache As WS_Geocache In wsData
-								If tmpCache.images IsNot Nothing AndAlso tmpCache.images.Count > 0 Then
-									' referenceCode is used as the Collection key, so it has to
-									' match the GPX name of the cache.
-									Dim bmwCache As cacheClass = gpxWPT(tmpCache.referenceCode)
-									For Each tmpImage As WS_Image In tmpCache.images
-										' Images are matched by URL, so an image already in the
-										' list is not added twice.
-										tmpC1 = bmwCache.getImageByURL(tmpImage.url)
-										If tmpC1 Is Nothing Then
-											tmpC1 = New cacheImageClass
-											tmpC1.text = tmpImage.description
-											tmpC1.url = tmpImage.url
-											bmwCache.imageList.Add(tmpC1)
-										End If
-									Next
+					'##########################################################################################
+				End If
+			End If
+			' Ids go to the web service in batches of up to 50. The batch is also sent at the last
+			' cache, queued or skipped, so a partial batch is not left over.
+			If urlCntr >= 50 Or (filesDir = gpxWPT.Count And urlCntr > 0) Then
+				Dim wsData() As WS_Geocache = WebService.GetGeocacheLiveData(urlLst, useCookie)
+				If wsData IsNot Nothing Then
+					For Each tmpCache As WS_Geocache In wsData
+						If tmpCache.images IsNot Nothing AndAlso tmpCache.images.Count > 0 Then
+							' referenceCode is used as the Collection key, so it has to
+							' match the GPX name of the cache.
+							Dim bmwCache As cacheClass = gpxWPT(tmpCache.referenceCode)
+							For Each tmpImage As WS_Image In tmpCache.images
+								' Images are matched by URL, so an image already in the
+								' list is not added twice.
+								tmpC1 = bmwCache.getImageByURL(tmpImage.url)
+								If tmpC1 Is Nothing Then
+									tmpC1 = New cacheImageClass
+									tmpC1.text = tmpImage.description
+									tmpC1.url = tmpImage.url
+									bmwCache.imageList.Add(tmpC1)
 								End If
 							Next
 						End If
-						urlLst = ""
-						urlCntr = 0
-						' Exports with more than 1500 caches wait 1.5 s after each batch. For 3000
-						' caches that is 60 batches and at least 90 s.
-						If gpxWPT.Count > 1500 Then
-							System.Threading.Thread.Sleep(1500)
-						End If
-					End If
-					'##########################################################################################
+					Next
+				End If
+				urlLst = ""
+				urlCntr = 0
+				' Exports with more than 1500 caches wait 1.5 s after each batch. For 3000
+				' caches that is 60 batches and at least 90 s.
+				If gpxWPT.Count > 1500 Then
+					System.Threading.Thread.Sleep(1500)
 				End If
 			End If
 			'############################################################################################
@@ -365,7 +370,7 @@ Partial Public Class MainForm
 	End Function
 
 	Private Function CacheHasImages(ByVal outputDir As String, ByVal id As String) As Boolean
-		For Each fileStr As String In Directory.GetFiles(outputDir, id & "*.*")
+		For Each fileStr As String In Directory.GetFiles(outputDir, id & "_*.*")
 			' The attribute picture does not count as a downloaded image.
 			If InStr(fileStr, "_Attributes.jpg", CompareMethod.Text) = 0 Then
 				Return True
@@ -507,7 +512,12 @@ Partial Public Class MainForm
 			Ratio = 1 / Math.Max(pic.Image.Width / spoilerMax_X, pic.Image.Height / spoilerMax_Y)
 			grphOld = New Bitmap(pic.Image)
 			grphNew = New Bitmap(CInt(grphOld.Width * Ratio), CInt(grphOld.Height * Ratio))
-			Graphics.FromImage(grphNew).DrawImage(grphOld, 0, 0, grphNew.Width + 1, grphNew.Height + 1)
+			With Graphics.FromImage(grphNew)
+				.DrawImage(grphOld, 0, 0, grphNew.Width + 1, grphNew.Height + 1)
+				.Dispose()
+			End With
+			grphOld.Dispose()
+			pic.Image.Dispose()
 			pic.Image = grphNew
 		End If
 		pic = Nothing

@@ -98,7 +98,9 @@ Partial Public Class MainForm
             End If
         Next
 
-        Return Image.FromHbitmap(myImage.GetHbitmap)
+        ' The bitmap itself is handed back: the caller saves and disposes it.
+        G.Dispose()
+        Return myImage
     End Function
 
     ''' <summary>

@@ -4,7 +4,8 @@ Imports Newtonsoft.Json
 
 Module WebService
     ''' <summary>
-    ''' Fetched once, then shared by both functions for the rest of the process.
+    ''' Fetched when empty, then shared by both functions. A failed call empties it, so a token
+    ''' that ran out or was never one is fetched anew for the next call.
     ''' </summary>
     Private curToken As String = ""
 
@@ -27,6 +28,7 @@ Module WebService
         Dim data As String = getHTTP("https://api.groundspeak.com/v1/geocaches?referenceCodes=" & referenceCodes & "&lite=false&expand=images:20&fields=" & fields, True, "", curToken)
         ' Empty means the request failed or the retry was cancelled, so callers receive Nothing.
         If data = "" Then
+            curToken = ""
             ret_value = Nothing
         Else
             ret_value = JsonConvert.DeserializeObject(Of WS_Geocache())(data)
@@ -51,6 +53,7 @@ Module WebService
 
         Dim data As String = getHTTP("https://api.groundspeak.com/v1/users/me?fields=" & fields, True, "", curToken)
         If data = "" Then
+            curToken = ""
             ret_value = Nothing
         Else
             ret_value = JsonConvert.DeserializeObject(Of WS_GeocacheUser)(data)

@@ -64,6 +64,7 @@ Public Class deviceClass
         Dim hasSpoilers As Boolean = False
         Dim deviceId As String = ""
         Dim ggz As String = ""
+        Dim reader As Xml.XmlReader = Nothing
         Try
             For Each dr As String In DriveList
                 photoFolder = dr & "garmin\"
@@ -71,7 +72,6 @@ Public Class deviceClass
                 If found Then
                     strDeviceXMLFile = photoFolder + "GarminDevice.xml"
                     If (System.IO.File.Exists(strDeviceXMLFile)) Then
-                        Dim reader As Xml.XmlReader
                         Dim settings As New XmlReaderSettings
                         ' Fragment conformance and no character checking let loosely formed files
                         ' still be read.
@@ -122,7 +122,8 @@ Public Class deviceClass
                 End If
             Next
         Catch ex As Exception
-            ' Any read or parse failure leaves the device unavailable.
+            ' Any read or parse failure leaves the device unavailable, and the file is let go.
+            If reader IsNot Nothing Then reader.Close()
             descr = ""
         End Try
 

@@ -37,6 +37,17 @@ Public Class DeviceTests
         Assert.False(Directory.Exists("/garmin/GeocachePhotos/b"))
         Assert.Equal(rpl(My.Resources.Message1012, "2"), Messages(0))
         Assert.Equal(rpl(My.Resources.Message1012, "1"), Messages(1))
+
+        ' A copy that fails (a file stands where the folder B belongs) leaves the window usable.
+        SaveSetting(registryApp, "Settings", "OwnDirectory", "")
+        Directory.Delete("/garmin/GeocachePhotos/B", True)
+        File.WriteAllText("/garmin/GeocachePhotos/B", "")
+        WithMainForm(Sub(f)
+                         Assert.True(WaitFor(Function() f.Button2.Enabled, 5), "device not found")
+                         f.Button2.PerformClick()
+                         Assert.True(f.MenuStrip1.Enabled AndAlso f.Button1.Enabled)
+                     End Sub)
+        Assert.Contains("GC12AB_", Messages.Single())
     End Sub
 
     <Fact>
@@ -93,6 +104,16 @@ Public Class DeviceTests
         Assert.Equal("alt", File.ReadAllText(Path.Combine(own, "GC12AB_photo.jpg")))
         Assert.Equal("ab_x.jpg", File.ReadAllText(Path.Combine(own, "ab_x.jpg")))
         Assert.True(File.Exists(Path.Combine(own, "GC12AB_Spoiler Karte.jpg")))
+
+        ' A copy that fails leaves the window usable. The tests run as root, so the kernel's /proc
+        ' stands for a folder that takes no files, such as a write-protected card.
+        SaveSetting(registryApp, "Settings", "OwnImagePath", "/proc")
+        WithMainForm(Sub(f)
+                         AnswerDialog()
+                         f.Button3.PerformClick()
+                         Assert.True(f.MenuStrip1.Enabled AndAlso f.Button1.Enabled)
+                     End Sub)
+        Assert.StartsWith(My.Resources.Message1011.Split("%"c)(0), Messages.Single())
     End Sub
 
     <Fact>

@@ -195,24 +195,31 @@ Public Class MainWindowTests
     Public Sub ContentList_RowsFilterEscape_AndRememberedLayout()
         FreshSettings()
         SaveSetting(registryApp, "Settings", "GPXFile", SampleGpx)
-        ' Not processed yet: no output folder, every cache still listed, without image counts.
+        ' Not processed yet: no output folder, every cache still listed, without image counts. A
+        ' double click on a column header, with no row selected, opens nothing: Windows hands it to
+        ' the handler with row -1 (Mono raises none for a header).
+        Dim headerClick As Exception = Nothing
         WithMainForm(Sub(f)
                          Answer(Of CacheListForm)(Sub(l)
                                                       Try
                                                           Assert.True(WaitFor(Function() l.DataGridView1.Rows.Count = 4, 20))
                                                           Assert.All(l.DataGridView1.Rows.Cast(Of DataGridViewRow), Sub(r) Assert.Null(r.Cells(6).Value))
+                                                          l.DataGridView1.ClearSelection()
+                                                          headerClick = Record.Exception(Sub() GetType(CacheListForm).GetMethod("DataGridView1_CellMouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l, {l.DataGridView1, New DataGridViewCellMouseEventArgs(1, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0))}))
                                                       Finally
                                                           l.Close()
                                                       End Try
                                                   End Sub)
                          f.GPXInhaltAnzeigenToolStripMenuItem.PerformClick()
                      End Sub)
+        Assert.Null(headerClick)
         Dim outDir As String = Path.Combine(Work, "sample")
         Directory.CreateDirectory(outDir)
         For Each name As String In {"GC1A2B_Spoiler.jpg", "GC1A2B_Karte.jpg", "GC1A2B_Attributes.jpg"}
             File.WriteAllText(Path.Combine(outDir, name), "")
         Next
-        File.WriteAllText(Path.Combine(outDir, "cachelist.dat"), "GC3C4D" & vbCrLf)
+        ' Read: GC3C4D; a longer code that starts with GC1A2B is not GC1A2B.
+        File.WriteAllText(Path.Combine(outDir, "cachelist.dat"), "GC3C4D" & vbCrLf & "GC1A2BC" & vbCrLf)
         WithMainForm(Sub(f)
                          Answer(Of CacheListForm)(Sub(l)
                                                       Assert.True(WaitFor(Function() l.DataGridView1.Rows.Count = 4, 20))

@@ -48,22 +48,56 @@ Public Class ProcessTests
         Prepare("SelectionMode", "2")
         Dim outDir As String = Path.Combine(Work, "sample")
         Directory.CreateDirectory(outDir)
-        File.WriteAllText(Path.Combine(outDir, "cachelist.dat"), "GC1A2B" & vbCrLf)
+        ' Listed: GC1A2B, a longer code that starts with GC3C4D, and the last cache, GC7G8H.
+        File.WriteAllText(Path.Combine(outDir, "cachelist.dat"), "GC1A2B" & vbCrLf & "GC3C4DA" & vbCrLf & "GC7G8H" & vbCrLf)
         File.WriteAllText(Path.Combine(outDir, "GC9Z9Z_alt.jpg"), "")
         File.WriteAllText(Path.Combine(outDir, "notiz.jpg"), "")
         WithMainForm(Sub(f) RunProcessing(f))
-        ' Mode 2 skips the listed cache; the orphan of a cache not in the GPX is gone.
+        ' Mode 2 skips the listed caches; the orphan of a cache not in the GPX is gone.
         Assert.Equal({"GC3C4D_Hinweis  Baum Stein.jpg", "GC5E6F_Here you go.jpg", "notiz.jpg"}, OutputFiles())
 
-        ' Mode 1 skips caches that have images, mode 0 takes them all.
+        ' Mode 1 skips caches that have images, mode 0 takes them all. The images of a longer code
+        ' (kept, with cleanup off) are not GC1A2B's.
         File.Delete(Path.Combine(outDir, "GC3C4D_Hinweis  Baum Stein.jpg"))
         File.WriteAllText(Path.Combine(outDir, "GC3C4D_eigenes.jpg"), "")
+        File.WriteAllText(Path.Combine(outDir, "GC1A2BC_alt.jpg"), "")
         SaveSetting(registryApp, "Settings", "SelectionMode", "1")
+        SaveSetting(registryApp, "Settings", "CleanupImages", "0")
         WithMainForm(Sub(f) RunProcessing(f))
-        Assert.Equal({"GC1A2B_Spoiler (1).jpg", "GC1A2B_Spoiler.jpg", "GC3C4D_eigenes.jpg", "GC5E6F_Here you go.jpg", "notiz.jpg"}, OutputFiles())
+        Assert.Equal({"GC1A2BC_alt.jpg", "GC1A2B_Spoiler (1).jpg", "GC1A2B_Spoiler.jpg", "GC3C4D_eigenes.jpg", "GC5E6F_Here you go.jpg", "notiz.jpg"}, OutputFiles())
         SaveSetting(registryApp, "Settings", "SelectionMode", "0")
         WithMainForm(Sub(f) RunProcessing(f))
         Assert.Contains("GC3C4D_Hinweis  Baum Stein.jpg", OutputFiles())
+
+        ' A GPX that breaks off midway ends the run as cancelled, and cleanup deletes nothing.
+        Dim broken As String = Path.Combine(Work, "broken", "sample.gpx")
+        Directory.CreateDirectory(Path.GetDirectoryName(broken))
+        Dim text As String = File.ReadAllText(SampleGpx)
+        File.WriteAllText(broken, text.Substring(0, text.IndexOf("<name>GC3C4D")))
+        SaveSetting(registryApp, "Settings", "GPXFile", broken)
+        SaveSetting(registryApp, "Settings", "CleanupImages", "1")
+        SaveSetting(registryApp, "Settings", "ShowError", "0")
+        Dim before() As String = OutputFiles()
+        WithMainForm(Sub(f)
+                         RunProcessing(f)
+                         Assert.Equal(My.Resources.Message1026, f.ToolStripStatusLabel4.Text)
+                     End Sub)
+        Assert.Equal(before, OutputFiles())
+    End Sub
+
+    <Fact>
+    Public Sub RejectedToken_IsFetchedAnewForTheNextCall()
+        Prepare()
+        ' A token the API no longer takes, as one past its lifetime.
+        GetType(MainForm).Assembly.GetType("IxvoNia.WebService").GetField("curToken", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, "token-expired")
+        WithMainForm(Sub(f)
+                         Reply = DialogResult.Cancel
+                         RunProcessing(f)
+                         Assert.Empty(OutputFiles())
+                         RunProcessing(f)
+                     End Sub)
+        Assert.Single(Messages)
+        Assert.Equal(4, OutputFiles().Length)
     End Sub
 
     <Fact>
