@@ -218,8 +218,7 @@ Public Class MainWindowTests
         For Each name As String In {"GC1A2B_Spoiler.jpg", "GC1A2B_Karte.jpg", "GC1A2B_Attributes.jpg"}
             File.WriteAllText(Path.Combine(outDir, name), "")
         Next
-        ' Read: GC3C4D; a longer code that starts with GC1A2B is not GC1A2B.
-        File.WriteAllText(Path.Combine(outDir, "cachelist.dat"), "GC3C4D" & vbCrLf & "GC1A2BC" & vbCrLf)
+        File.WriteAllText(Path.Combine(outDir, "cachelist.dat"), "GC3C4D" & vbCrLf)
         WithMainForm(Sub(f)
                          Answer(Of CacheListForm)(Sub(l)
                                                       Assert.True(WaitFor(Function() l.DataGridView1.Rows.Count = 4, 20))

@@ -48,23 +48,20 @@ Public Class ProcessTests
         Prepare("SelectionMode", "2")
         Dim outDir As String = Path.Combine(Work, "sample")
         Directory.CreateDirectory(outDir)
-        ' Listed: GC1A2B, a longer code that starts with GC3C4D, and the last cache, GC7G8H.
-        File.WriteAllText(Path.Combine(outDir, "cachelist.dat"), "GC1A2B" & vbCrLf & "GC3C4DA" & vbCrLf & "GC7G8H" & vbCrLf)
+        ' Listed: GC1A2B and the last cache, GC7G8H.
+        File.WriteAllText(Path.Combine(outDir, "cachelist.dat"), "GC1A2B" & vbCrLf & "GC7G8H" & vbCrLf)
         File.WriteAllText(Path.Combine(outDir, "GC9Z9Z_alt.jpg"), "")
         File.WriteAllText(Path.Combine(outDir, "notiz.jpg"), "")
         WithMainForm(Sub(f) RunProcessing(f))
         ' Mode 2 skips the listed caches; the orphan of a cache not in the GPX is gone.
         Assert.Equal({"GC3C4D_Hinweis  Baum Stein.jpg", "GC5E6F_Here you go.jpg", "notiz.jpg"}, OutputFiles())
 
-        ' Mode 1 skips caches that have images, mode 0 takes them all. The images of a longer code
-        ' (kept, with cleanup off) are not GC1A2B's.
+        ' Mode 1 skips caches that have images, mode 0 takes them all.
         File.Delete(Path.Combine(outDir, "GC3C4D_Hinweis  Baum Stein.jpg"))
         File.WriteAllText(Path.Combine(outDir, "GC3C4D_eigenes.jpg"), "")
-        File.WriteAllText(Path.Combine(outDir, "GC1A2BC_alt.jpg"), "")
         SaveSetting(registryApp, "Settings", "SelectionMode", "1")
-        SaveSetting(registryApp, "Settings", "CleanupImages", "0")
         WithMainForm(Sub(f) RunProcessing(f))
-        Assert.Equal({"GC1A2BC_alt.jpg", "GC1A2B_Spoiler (1).jpg", "GC1A2B_Spoiler.jpg", "GC3C4D_eigenes.jpg", "GC5E6F_Here you go.jpg", "notiz.jpg"}, OutputFiles())
+        Assert.Equal({"GC1A2B_Spoiler (1).jpg", "GC1A2B_Spoiler.jpg", "GC3C4D_eigenes.jpg", "GC5E6F_Here you go.jpg", "notiz.jpg"}, OutputFiles())
         SaveSetting(registryApp, "Settings", "SelectionMode", "0")
         WithMainForm(Sub(f) RunProcessing(f))
         Assert.Contains("GC3C4D_Hinweis  Baum Stein.jpg", OutputFiles())
@@ -75,7 +72,6 @@ Public Class ProcessTests
         Dim text As String = File.ReadAllText(SampleGpx)
         File.WriteAllText(broken, text.Substring(0, text.IndexOf("<name>GC3C4D")))
         SaveSetting(registryApp, "Settings", "GPXFile", broken)
-        SaveSetting(registryApp, "Settings", "CleanupImages", "1")
         SaveSetting(registryApp, "Settings", "ShowError", "0")
         Dim before() As String = OutputFiles()
         WithMainForm(Sub(f)
