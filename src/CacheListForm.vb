@@ -13,15 +13,15 @@ Public Class CacheListForm
 
         ' A stored Width marks that settings were saved before. Val of a missing value gives 0,
         ' and widths of 0 are ignored.
-        If GetSetting("GarminDownloadHandler", "CacheListForm", "Width", "") <> "" Then
+        If GetSetting(registryApp, "CacheListForm", "Width", "") <> "" Then
 
-            Me.Left = Val(GetSetting("GarminDownloadHandler", "CacheListForm", "Left", ""))
-            Me.Top = Val(GetSetting("GarminDownloadHandler", "CacheListForm", "Top", ""))
-            Me.Width = Val(GetSetting("GarminDownloadHandler", "CacheListForm", "Width", ""))
-            Me.Height = Val(GetSetting("GarminDownloadHandler", "CacheListForm", "Height", ""))
+            Me.Left = Val(GetSetting(registryApp, "CacheListForm", "Left", ""))
+            Me.Top = Val(GetSetting(registryApp, "CacheListForm", "Top", ""))
+            Me.Width = Val(GetSetting(registryApp, "CacheListForm", "Width", ""))
+            Me.Height = Val(GetSetting(registryApp, "CacheListForm", "Height", ""))
 
             For Each column In DataGridView1.Columns
-                wid = Val(GetSetting("GarminDownloadHandler", "CacheListForm", "Col" + column.Name, ""))
+                wid = Val(GetSetting(registryApp, "CacheListForm", "Col" + column.Name, ""))
                 If wid > 0 Then
                     column.Width = wid
                 End If
@@ -34,13 +34,13 @@ Public Class CacheListForm
 
         Dim column As DataGridViewColumn
 
-        SaveSetting("GarminDownloadHandler", "CacheListForm", "Left", Me.Left.ToString)
-        SaveSetting("GarminDownloadHandler", "CacheListForm", "Top", Me.Top.ToString)
-        SaveSetting("GarminDownloadHandler", "CacheListForm", "Width", Me.Width.ToString)
-        SaveSetting("GarminDownloadHandler", "CacheListForm", "Height", Me.Height.ToString)
+        SaveSetting(registryApp, "CacheListForm", "Left", Me.Left.ToString)
+        SaveSetting(registryApp, "CacheListForm", "Top", Me.Top.ToString)
+        SaveSetting(registryApp, "CacheListForm", "Width", Me.Width.ToString)
+        SaveSetting(registryApp, "CacheListForm", "Height", Me.Height.ToString)
         For Each column In DataGridView1.Columns
             ' Widths are keyed by column name, so renaming a column drops its saved width.
-            SaveSetting("GarminDownloadHandler", "CacheListForm", "Col" + column.Name, column.Width.ToString)
+            SaveSetting(registryApp, "CacheListForm", "Col" + column.Name, column.Width.ToString)
         Next
 
     End Sub

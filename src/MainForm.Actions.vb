@@ -82,7 +82,7 @@ Partial Public Class MainForm
         If MsgBox(My.Resources.Message1042, (MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation), Application.ProductName) = MsgBoxResult.Yes Then
             ' This removes all saved settings, including the login cookie and paths, then reloads
             ' the form to apply the defaults.
-            Registry.CurrentUser.DeleteSubKeyTree("Software\VB and VBA Program Settings\GarminDownloadHandler\Settings")
+            Registry.CurrentUser.DeleteSubKeyTree("Software\VB and VBA Program Settings\" & registryApp & "\Settings")
             MainForm_Load(Nothing, New EventArgs)
         End If
     End Sub
@@ -140,8 +140,8 @@ Partial Public Class MainForm
             ' With loginwww = 1 the saved cookie is reused only if the search page comes back
             ' showing the user-name span. Otherwise it is cleared so a fresh login follows.
             If loginwww = 1 And useCookie <> "" Then
-                Dim result As String = getHTTP("https://www.geocaching.com/play/search", False, useCookie, "")
-                If result = "" Or InStr(result, "<span class=""user-name"">") = 0 Then
+                Dim result As String = getHTTP(checkPage, False, useCookie, "")
+                If result = "" Or InStr(result, checkLoggedInElement) = 0 Then
                     useCookie = ""
                 End If
             End If
@@ -151,11 +151,11 @@ Partial Public Class MainForm
                 Dim cookieProcess As New System.Diagnostics.Process()
                 cookieProcess.StartInfo.UseShellExecute = False
                 cookieProcess.StartInfo.FileName = Path.GetDirectoryName(Application.ExecutablePath) + "\GC_GetCookie.exe"
-                cookieProcess.StartInfo.Arguments = "https://www.geocaching.com/account/login"
+                cookieProcess.StartInfo.Arguments = loginPage
                 cookieProcess.Start()
                 cookieProcess.WaitForExit()
                 cookieProcess.Close()
-                useCookie = GetSetting("GarminDownloadHandler", "Settings", "LastCookie", "")
+                useCookie = GetSetting(registryApp, "Settings", "LastCookie", "")
             End If
             Me.Enabled = True
             ' A cookie without "gspkauth=" is only warned about and not saved. Processing still
@@ -163,7 +163,7 @@ Partial Public Class MainForm
             If InStr(useCookie, "gspkauth=") = 0 Then
                 MsgBox(rpl(My.Resources.Message1034, "", "", "", "", ""), MsgBoxStyle.Exclamation)
             Else
-                SaveSetting("GarminDownloadHandler", "Settings", "LastCookie", useCookie)
+                SaveSetting(registryApp, "Settings", "LastCookie", useCookie)
             End If
             ToolStripStatusLabel4.Text = ""
             Me.Refresh()
@@ -419,12 +419,12 @@ Partial Public Class MainForm
         ' When device analysis found a spoiler-capable device, its image path is used and stored
         ' without asking.
         If deviceAnalyze = 1 AndAlso device.isAvailable AndAlso device.spoilerEnabled AndAlso device.imagePath <> "" Then
-            SaveSetting("GarminDownloadHandler", "Settings", "GarminPath", device.imagePath)
+            SaveSetting(registryApp, "Settings", "GarminPath", device.imagePath)
             GetGarminImageDirectory = device.imagePath
             Exit Function
         End If
 
-        fod.SelectedPath = GetSetting("GarminDownloadHandler", "Settings", "GarminPath", "")
+        fod.SelectedPath = GetSetting(registryApp, "Settings", "GarminPath", "")
         If (fod.SelectedPath <> "" And Not Directory.Exists(fod.SelectedPath)) Then
             If MsgBox(rpl(My.Resources.Message1014, fod.SelectedPath, "", "", "", ""), (MsgBoxStyle.Exclamation Or MsgBoxStyle.OkCancel)) = MsgBoxResult.Cancel Then
                 Return ""
@@ -437,7 +437,7 @@ Partial Public Class MainForm
             fod.ShowNewFolderButton = False
             fod.Description = My.Resources.Message1015 + IIf(fod.SelectedPath <> "", " " + rpl(My.Resources.Message1016, fod.SelectedPath, "", "", "", ""), "")
             If fod.ShowDialog = Windows.Forms.DialogResult.Cancel Then Return ""
-            SaveSetting("GarminDownloadHandler", "Settings", "GarminPath", fod.SelectedPath)
+            SaveSetting(registryApp, "Settings", "GarminPath", fod.SelectedPath)
         End If
         If Not Directory.Exists(fod.SelectedPath) Then
             MsgBox(My.Resources.Message1017, MsgBoxStyle.Exclamation)
@@ -466,7 +466,7 @@ Partial Public Class MainForm
         Dim zielDir As String
         Dim fod As New FolderBrowserDialog
 
-        fod.SelectedPath = GetSetting("GarminDownloadHandler", "Settings", "OwnImagePath", "")
+        fod.SelectedPath = GetSetting(registryApp, "Settings", "OwnImagePath", "")
         If (fod.SelectedPath <> "" And Not Directory.Exists(fod.SelectedPath)) Then
             If MsgBox(rpl(My.Resources.Message1014, fod.SelectedPath, "", "", "", ""), (MsgBoxStyle.Exclamation Or MsgBoxStyle.OkCancel)) = MsgBoxResult.Cancel Then
                 Return ""
@@ -477,7 +477,7 @@ Partial Public Class MainForm
         fod.Description = My.Resources.Message1031 + IIf(fod.SelectedPath <> "", " " + rpl(My.Resources.Message1016, fod.SelectedPath, "", "", "", ""), "")
         ' This dialog is always shown, even when a saved folder exists.
         If fod.ShowDialog = Windows.Forms.DialogResult.Cancel Then Return ""
-        SaveSetting("GarminDownloadHandler", "Settings", "OwnImagePath", fod.SelectedPath)
+        SaveSetting(registryApp, "Settings", "OwnImagePath", fod.SelectedPath)
 
         If Not Directory.Exists(fod.SelectedPath) Then
             MsgBox(My.Resources.Message1017, MsgBoxStyle.Exclamation)

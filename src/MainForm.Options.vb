@@ -22,9 +22,9 @@ Partial Public Class MainForm
         Text = Application.ProductName & " - " & Replace(Application.ProductVersion, ".0.0", "")
         Label1.Text = My.Resources.InfoText1
         ' The output path defaults to the desktop if none has been saved.
-        outputPath = GetSetting("GarminDownloadHandler", "Settings", "OutputPath", Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
-        gpxFile = GetSetting("GarminDownloadHandler", "Settings", "GPXFile", "")
-        zipfile = GetSetting("GarminDownloadHandler", "Settings", "ZIPFile", "")
+        outputPath = GetSetting(registryApp, "Settings", "OutputPath", Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
+        gpxFile = GetSetting(registryApp, "Settings", "GPXFile", "")
+        zipfile = GetSetting(registryApp, "Settings", "ZIPFile", "")
 
         ' Index 0 is the program path. Every argument is tested, and a later file argument
         ' replaces an earlier one.
@@ -56,51 +56,51 @@ Partial Public Class MainForm
 
         ' Values are read with Val, so a missing or non-numeric entry gives 0 for the flags
         ' that have no default.
-        cleanupImg = Val(GetSetting("GarminDownloadHandler", "Settings", "CleanupImages", "1"))
+        cleanupImg = Val(GetSetting(registryApp, "Settings", "CleanupImages", "1"))
         CleanupImagesToolStripMenuItem.Checked = (cleanupImg = 1)
-        loginwww = Val(GetSetting("GarminDownloadHandler", "Settings", "LoginWWW", "0"))
+        loginwww = Val(GetSetting(registryApp, "Settings", "LoginWWW", "0"))
         ' Only 0, 1 and 2 are valid. Any other stored value leaves all three items unchecked.
         LoginToolStripMenuItem0.Checked = (loginwww = 0)
         LoginToolStripMenuItem1.Checked = (loginwww = 1)
         LoginToolStripMenuItem2.Checked = (loginwww = 2)
-        getAllFiles = Val(GetSetting("GarminDownloadHandler", "Settings", "GetAllFiles", "0"))
+        getAllFiles = Val(GetSetting(registryApp, "Settings", "GetAllFiles", "0"))
         AllImagesToolStripMenuItem.Checked = (getAllFiles = 1)
         SpoilersOnlyToolStripMenuItem.Checked = (getAllFiles = 0)
         KeineBilderToolStripMenuItem.Checked = (getAllFiles = 2)
-        selMode = Val(GetSetting("GarminDownloadHandler", "Settings", "SelectionMode", "1"))
+        selMode = Val(GetSetting(registryApp, "Settings", "SelectionMode", "1"))
         CacheModeToolStripMenuItem0.Checked = (selMode = 0)
         CacheModeToolStripMenuItem1.Checked = (selMode = 1)
         CacheModeToolStripMenuItem2.Checked = (selMode = 2)
 
-        addCoordinates = Val(GetSetting("GarminDownloadHandler", "Settings", "AddCoordinates", "0"))
+        addCoordinates = Val(GetSetting(registryApp, "Settings", "AddCoordinates", "0"))
         BilderMitKoordinatenVersehenToolStripMenuItem.Checked = (addCoordinates = 1)
-        rotateImage = Val(GetSetting("GarminDownloadHandler", "Settings", "RotateImage", "0"))
+        rotateImage = Val(GetSetting(registryApp, "Settings", "RotateImage", "0"))
         QuerformatNachHochformatToolStripMenuItem.Checked = (rotateImage = 1)
         HochformatNachQuerformatToolStripMenuItem.Checked = (rotateImage = 2)
-        createAttributes = Val(GetSetting("GarminDownloadHandler", "Settings", "CreateAttributes", "0"))
+        createAttributes = Val(GetSetting(registryApp, "Settings", "CreateAttributes", "0"))
         BilderMitAttributenErzeugenToolStripMenuItem.Checked = (createAttributes = 1)
-        deviceAnalyze = Val(GetSetting("GarminDownloadHandler", "Settings", "DeviceAnalyze", "1"))
+        deviceAnalyze = Val(GetSetting(registryApp, "Settings", "DeviceAnalyze", "1"))
         GeräteeigenschaftenAuslesenToolStripMenuItem.Checked = (deviceAnalyze = 1)
         ' The analyzer thread is started by the first load only; a Thread starts once, and a reset
         ' loads again. FormClosing aborts it if it is still running.
         If deviceAnlayzerThread.ThreadState = Threading.ThreadState.Unstarted Then deviceAnlayzerThread.Start()
 
-        garminDir = Val(GetSetting("GarminDownloadHandler", "Settings", "GarminDirectory", "0"))
+        garminDir = Val(GetSetting(registryApp, "Settings", "GarminDirectory", "0"))
         GarminZielverzeichnis0.Checked = (garminDir = 0)
         GarminZielverzeichnis1.Checked = (garminDir = 1)
         GarminZielverzeichnis2.Checked = (garminDir = 2)
         Button2.Text = My.Resources.Message1038
         ' The delay is stored as its value (0, 1, 3, 5 or minMB), not as a menu index.
         ' Changing minMB means a saved minMB value no longer checks any item.
-        dnlDelay = Val(GetSetting("GarminDownloadHandler", "Settings", "Delay", "0"))
+        dnlDelay = Val(GetSetting(registryApp, "Settings", "Delay", "0"))
         DelayToolStripMenuItem0.Checked = (dnlDelay = 0)
         DelayToolStripMenuItem1.Checked = (dnlDelay = 1)
         DelayToolStripMenuItem2.Checked = (dnlDelay = 3)
         DelayToolStripMenuItem3.Checked = (dnlDelay = 5)
         DelayToolStripMenuItem4.Checked = (dnlDelay = minMB)
-        showError = Val(GetSetting("GarminDownloadHandler", "Settings", "ShowError", "1"))
+        showError = Val(GetSetting(registryApp, "Settings", "ShowError", "1"))
         ShowErrorMessagesToolStripMenuItem.Checked = (showError = 1)
-        offsetMode = Val(GetSetting("GarminDownloadHandler", "Settings", "OffsetMode", "0"))
+        offsetMode = Val(GetSetting(registryApp, "Settings", "OffsetMode", "0"))
         NoOffsetToolStripMenuItem.Checked = (offsetMode = 0)
         Down1ToolStripMenuItem.Checked = (offsetMode = 1)
         Down2ToolStripMenuItem.Checked = (offsetMode = 2)
@@ -113,19 +113,19 @@ Partial Public Class MainForm
         Up4ToolStripMenuItem.Checked = (offsetMode = -4)
         Up5ToolStripMenuItem.Checked = (offsetMode = -5)
 
-        ownDir = GetSetting("GarminDownloadHandler", "Settings", "OwnDirectory", "")
+        ownDir = GetSetting(registryApp, "Settings", "OwnDirectory", "")
 
-        Dim tmpStr As String = GetSetting("GarminDownloadHandler", "Settings", "SpoilerText", "")
+        Dim tmpStr As String = GetSetting(registryApp, "Settings", "SpoilerText", "")
         ' An empty list is seeded with the defaults and saved at once. This means a stored
         ' empty list is refilled on the next start.
         If tmpStr = "" Then
             tmpStr = "Spoiler" & vbCrLf & "Hilfe" & vbCrLf & "Help" & vbCrLf & "Hinweis" & vbCrLf & "Hint" & vbCrLf & "Hier" & vbCrLf & "Here" & vbCrLf
-            SaveSetting("GarminDownloadHandler", "Settings", "SpoilerText", tmpStr)
+            SaveSetting(registryApp, "Settings", "SpoilerText", tmpStr)
         End If
         SplitSpoilerTexte(tmpStr, spoilerText, spoilerExclude)
 
         ReadSpoilerMaxValues()
-        useCookie = GetSetting("GarminDownloadHandler", "Settings", "LastCookie", "")
+        useCookie = GetSetting(registryApp, "Settings", "LastCookie", "")
 
         ' This is read from another program's settings key, not from this tool's.
         mysteryTrackerPath = GetSetting("MysterTracker", "Installation", "ExecutablePath", "")
@@ -238,7 +238,7 @@ Partial Public Class MainForm
         myOpenDirectory.Description = My.Resources.Message1005
         If myOpenDirectory.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
             outputPath = myOpenDirectory.SelectedPath
-            SaveSetting("GarminDownloadHandler", "Settings", "OutputPath", outputPath)
+            SaveSetting(registryApp, "Settings", "OutputPath", outputPath)
             ShowGPXFilename()
         End If
     End Sub
@@ -250,7 +250,7 @@ Partial Public Class MainForm
         cleanupImg = 1 - cleanupImg
         ' Str puts a leading space before non-negative numbers (Str(1) = " 1"), so Trim is
         ' needed.
-        SaveSetting("GarminDownloadHandler", "Settings", "CleanupImages", Trim(Str(cleanupImg)))
+        SaveSetting(registryApp, "Settings", "CleanupImages", Trim(Str(cleanupImg)))
     End Sub
 
     Private Sub LoginToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoginToolStripMenuItem0.Click, LoginToolStripMenuItem1.Click, LoginToolStripMenuItem2.Click
@@ -261,7 +261,7 @@ Partial Public Class MainForm
         If sender.Equals(LoginToolStripMenuItem1) Then loginwww = 1
         If sender.Equals(LoginToolStripMenuItem2) Then loginwww = 2
 
-        SaveSetting("GarminDownloadHandler", "Settings", "LoginWWW", Trim(Str(loginwww)))
+        SaveSetting(registryApp, "Settings", "LoginWWW", Trim(Str(loginwww)))
         ' The message is shown for both login choices, not for "no login".
         If loginwww > 0 Then MsgBox(rpl(My.Resources.Message1033, "", "", "", "", ""), MsgBoxStyle.Information)
     End Sub
@@ -280,20 +280,20 @@ Partial Public Class MainForm
         AllImagesToolStripMenuItem.Checked = (getAllFiles = 1)
         SpoilersOnlyToolStripMenuItem.Checked = (getAllFiles = 0)
         KeineBilderToolStripMenuItem.Checked = (getAllFiles = 2)
-        SaveSetting("GarminDownloadHandler", "Settings", "GetAllFiles", Trim(Str(getAllFiles)))
+        SaveSetting(registryApp, "Settings", "GetAllFiles", Trim(Str(getAllFiles)))
     End Sub
 
     Private Sub BilderMitKoordinatenVersehenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BilderMitKoordinatenVersehenToolStripMenuItem.Click
         BilderMitKoordinatenVersehenToolStripMenuItem.Checked = Not BilderMitKoordinatenVersehenToolStripMenuItem.Checked
         addCoordinates = 1 - addCoordinates
-        SaveSetting("GarminDownloadHandler", "Settings", "AddCoordinates", addCoordinates.ToString)
+        SaveSetting(registryApp, "Settings", "AddCoordinates", addCoordinates.ToString)
         EnableButton()
     End Sub
 
     Private Sub GeräteeigenschaftenAuslesenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GeräteeigenschaftenAuslesenToolStripMenuItem.Click
         GeräteeigenschaftenAuslesenToolStripMenuItem.Checked = Not GeräteeigenschaftenAuslesenToolStripMenuItem.Checked
         deviceAnalyze = 1 - deviceAnalyze
-        SaveSetting("GarminDownloadHandler", "Settings", "DeviceAnalyze", deviceAnalyze.ToString)
+        SaveSetting(registryApp, "Settings", "DeviceAnalyze", deviceAnalyze.ToString)
         EnableButton()
     End Sub
 
@@ -311,14 +311,14 @@ Partial Public Class MainForm
         End If
         QuerformatNachHochformatToolStripMenuItem.Checked = (rotateImage = 1)
         HochformatNachQuerformatToolStripMenuItem.Checked = (rotateImage = 2)
-        SaveSetting("GarminDownloadHandler", "Settings", "RotateImage", rotateImage.ToString)
+        SaveSetting(registryApp, "Settings", "RotateImage", rotateImage.ToString)
         EnableButton()
     End Sub
 
     Private Sub BilderMitAttributenErzeugenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BilderMitAttributenErzeugenToolStripMenuItem.Click
         BilderMitAttributenErzeugenToolStripMenuItem.Checked = Not BilderMitAttributenErzeugenToolStripMenuItem.Checked
         createAttributes = 1 - createAttributes
-        SaveSetting("GarminDownloadHandler", "Settings", "CreateAttributes", createAttributes.ToString)
+        SaveSetting(registryApp, "Settings", "CreateAttributes", createAttributes.ToString)
         EnableButton()
     End Sub
 
@@ -331,7 +331,7 @@ Partial Public Class MainForm
         ' Any sender other than items 1 and 2 selects 0.
         If Not sender.Equals(GarminZielverzeichnis1) And Not sender.Equals(GarminZielverzeichnis2) Then garminDir = 0
 
-        SaveSetting("GarminDownloadHandler", "Settings", "GarminDirectory", Trim(Str(garminDir)))
+        SaveSetting(registryApp, "Settings", "GarminDirectory", Trim(Str(garminDir)))
     End Sub
 
     Private Sub CacheModeToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CacheModeToolStripMenuItem0.Click, CacheModeToolStripMenuItem1.Click, CacheModeToolStripMenuItem2.Click
@@ -345,7 +345,7 @@ Partial Public Class MainForm
         Else
             selMode = 2
         End If
-        SaveSetting("GarminDownloadHandler", "Settings", "SelectionMode", Trim(Str(selMode)))
+        SaveSetting(registryApp, "Settings", "SelectionMode", Trim(Str(selMode)))
     End Sub
 
     Private Sub DelayToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DelayToolStripMenuItem0.Click, DelayToolStripMenuItem1.Click, DelayToolStripMenuItem2.Click, DelayToolStripMenuItem3.Click, DelayToolStripMenuItem4.Click
@@ -361,14 +361,14 @@ Partial Public Class MainForm
         ' Item 4 stores whatever minMB holds, and Load compares against the same value.
         If sender.Equals(DelayToolStripMenuItem4) Then dnlDelay = minMB
 
-        SaveSetting("GarminDownloadHandler", "Settings", "Delay", Trim(Str(dnlDelay)))
+        SaveSetting(registryApp, "Settings", "Delay", Trim(Str(dnlDelay)))
     End Sub
 
     Private Sub ShowErrorMessagesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowErrorMessagesToolStripMenuItem.Click
         ' Unlike the other toggles, this reads the item's state instead of flipping it, so the
         ' item must change its own check mark before Click fires.
         showError = IIf(ShowErrorMessagesToolStripMenuItem.Checked, 1, 0)
-        SaveSetting("GarminDownloadHandler", "Settings", "ShowError", Trim(Str(showError)))
+        SaveSetting(registryApp, "Settings", "ShowError", Trim(Str(showError)))
     End Sub
 
     Private Sub OffsetToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Down1ToolStripMenuItem.Click, Down2ToolStripMenuItem.Click, Down3ToolStripMenuItem.Click, Down4ToolStripMenuItem.Click, Down5ToolStripMenuItem.Click, Up5ToolStripMenuItem.Click, Up4ToolStripMenuItem.Click, Up3ToolStripMenuItem.Click, Up2ToolStripMenuItem.Click, Up1ToolStripMenuItem.Click, NoOffsetToolStripMenuItem.Click
@@ -394,7 +394,7 @@ Partial Public Class MainForm
         Else
             offsetMode = 0
         End If
-        SaveSetting("GarminDownloadHandler", "Settings", "OffsetMode", Trim(Str(offsetMode)))
+        SaveSetting(registryApp, "Settings", "OffsetMode", Trim(Str(offsetMode)))
     End Sub
 
     Private Sub SpoilertexteFestlegenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpoilertexteFestlegenToolStripMenuItem.Click
@@ -405,7 +405,7 @@ Partial Public Class MainForm
         SpoilerTextDialog.CreateControl()
         SpoilerTextDialog.ShowDialog()
         If SpoilerTextDialog.DialogResult = Windows.Forms.DialogResult.OK Then
-            tmpStr = GetSetting("GarminDownloadHandler", "Settings", "SpoilerText", "")
+            tmpStr = GetSetting(registryApp, "Settings", "SpoilerText", "")
             SplitSpoilerTexte(tmpStr, spoilerText, spoilerExclude)
         End If
     End Sub
@@ -429,7 +429,7 @@ Partial Public Class MainForm
         myOpenDirectory.Description = My.Resources.Message1047
         If myOpenDirectory.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
             ownDir = myOpenDirectory.SelectedPath
-            SaveSetting("GarminDownloadHandler", "Settings", "OwnDirectory", ownDir)
+            SaveSetting(registryApp, "Settings", "OwnDirectory", ownDir)
             ShowGPXFilename()
         End If
     End Sub

@@ -415,7 +415,7 @@ Partial Public Class MainForm
 
 	Private Function GetGarminGPXDirectory() As String
 		Dim fbd As New FolderBrowserDialog
-		fbd.SelectedPath = GetSetting("GarminDownloadHandler", "Settings", "GPXPath")
+		fbd.SelectedPath = GetSetting(registryApp, "Settings", "GPXPath")
 		' If the stored folder no longer exists, OK carries on to the dialog and Cancel aborts.
 		If fbd.SelectedPath <> "" And Not Directory.Exists(fbd.SelectedPath) Then
 			If MsgBox(rpl(My.Resources.Message1014, fbd.SelectedPath), MsgBoxStyle.Exclamation + MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
@@ -429,7 +429,7 @@ Partial Public Class MainForm
 			Return ""
 		End If
 		' The choice is saved before the existence check.
-		SaveSetting("GarminDownloadHandler", "Settings", "GPXPath", fbd.SelectedPath)
+		SaveSetting(registryApp, "Settings", "GPXPath", fbd.SelectedPath)
 		If Not Directory.Exists(fbd.SelectedPath) Then
 			MsgBox(My.Resources.Message1017, MsgBoxStyle.Exclamation)
 			Return ""
@@ -462,13 +462,13 @@ Partial Public Class MainForm
 		If zipfile <> "" And gpxFile <> "" And File.Exists(zipfile) Then
 			Label3.Text = zipfile
 			Label4.Text = outputPath & "\" & Path.GetFileNameWithoutExtension(gpxFile) & "\"
-			SaveSetting("GarminDownloadHandler", "Settings", "GPXFile", gpxFile)
-			SaveSetting("GarminDownloadHandler", "Settings", "ZIPFile", zipfile)
+			SaveSetting(registryApp, "Settings", "GPXFile", gpxFile)
+			SaveSetting(registryApp, "Settings", "ZIPFile", zipfile)
 		ElseIf gpxFile <> "" And File.Exists(gpxFile) Then
 			Label3.Text = gpxFile
 			Label4.Text = outputPath & "\" & Path.GetFileNameWithoutExtension(gpxFile) & "\"
-			SaveSetting("GarminDownloadHandler", "Settings", "GPXFile", gpxFile)
-			SaveSetting("GarminDownloadHandler", "Settings", "ZIPFile", "")
+			SaveSetting(registryApp, "Settings", "GPXFile", gpxFile)
+			SaveSetting(registryApp, "Settings", "ZIPFile", "")
 		ElseIf gpxFile <> "" Then
 			Label3.Text = My.Resources.Message1027
 			Label4.Text = "---"
