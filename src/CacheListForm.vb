@@ -73,8 +73,8 @@ Public Class CacheListForm
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer1.Tick
 
         Dim row As DataGridViewRow, reader As XmlReader, settings As XmlReaderSettings, inWpt As Boolean = False
-        Dim found As Boolean, numImages As Integer, img As Image, attFile As String
-        Dim counter As Integer = 0, cacheReadedList As String
+        Dim found As Boolean, numImages As Integer, img As Image, cacheListFile As String
+        Dim counter As Integer = 0, cacheReadList As String
 
         ' The timer only defers loading until the modal dialog is showing. Disabling it first
         ' makes the file load exactly once.
@@ -83,10 +83,10 @@ Public Class CacheListForm
         Me.Cursor = Cursors.WaitCursor
 
         ' outDir is joined without a separator, so it must end with a path separator.
-        attFile = (Me.outDir + "cachelist.dat")
-        cacheReadedList = ""
-        If File.Exists(attFile) Then
-            cacheReadedList = File.ReadAllText(attFile)
+        cacheListFile = (Me.outDir + "cachelist.dat")
+        cacheReadList = ""
+        If File.Exists(cacheListFile) Then
+            cacheReadList = File.ReadAllText(cacheListFile)
         End If
 
         settings = New XmlReaderSettings
@@ -123,8 +123,8 @@ Public Class CacheListForm
                     ' A GPX that was not processed yet has no output folder, and so no files.
                     Dim files() As String = If(Directory.Exists(Me.outDir), Directory.GetFiles(Me.outDir, row.Cells(1).Value + "_*"), New String() {})
                     numImages = 0
-                    For Each attachement As String In files
-                        If Path.GetFileName(attachement) <> row.Cells(1).Value + "_Attributes.jpg" Then
+                    For Each imageFile As String In files
+                        If Path.GetFileName(imageFile) <> row.Cells(1).Value + "_Attributes.jpg" Then
                             numImages = numImages + 1
                         Else
                             found = True
@@ -136,7 +136,7 @@ Public Class CacheListForm
                     row.Cells(7).Value = GetYesNoImage(found)
                     ' The cache counts as read when its code is a whole line of the list file.
                     ' Option Compare Text makes the match case-insensitive.
-                    row.Cells(8).Value = GetYesNoImage(InStr(vbCrLf & cacheReadedList, vbCrLf & row.Cells(1).Value & vbCrLf) > 0)
+                    row.Cells(8).Value = GetYesNoImage(InStr(vbCrLf & cacheReadList, vbCrLf & row.Cells(1).Value & vbCrLf) > 0)
                     inWpt = False
                     DataGridView1.Rows.Add(row)
                     counter = counter + 1

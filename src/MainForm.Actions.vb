@@ -55,17 +55,17 @@ Partial Public Class MainForm
             ' The form stays disabled while the external tool runs, because WaitForExit blocks.
             Me.Enabled = False
             Try
-                Dim magicProcess As New System.Diagnostics.Process()
-                magicProcess.StartInfo.FileName = mysteryTrackerPath
-                magicProcess.StartInfo.WorkingDirectory = Path.GetDirectoryName(mysteryTrackerPath)
-                magicProcess.StartInfo.UseShellExecute = False
+                Dim mysteryTrackerProcess As New System.Diagnostics.Process()
+                mysteryTrackerProcess.StartInfo.FileName = mysteryTrackerPath
+                mysteryTrackerProcess.StartInfo.WorkingDirectory = Path.GetDirectoryName(mysteryTrackerPath)
+                mysteryTrackerProcess.StartInfo.UseShellExecute = False
                 ' The GPX path is quoted so that paths with spaces reach MysteryTracker as one
                 ' argument.
-                magicProcess.StartInfo.Arguments = """" & gpxFile & """ /GGZ"
-                magicProcess.StartInfo.WindowStyle = ProcessWindowStyle.Normal
-                magicProcess.Start()
-                magicProcess.WaitForExit()
-                magicProcess.Close()
+                mysteryTrackerProcess.StartInfo.Arguments = """" & gpxFile & """ /GGZ"
+                mysteryTrackerProcess.StartInfo.WindowStyle = ProcessWindowStyle.Normal
+                mysteryTrackerProcess.Start()
+                mysteryTrackerProcess.WaitForExit()
+                mysteryTrackerProcess.Close()
                 ' MysteryTracker leaves the name of its last waypoint file in its own settings,
                 ' which are read after it exits. An empty value means there is nothing to copy
                 ' later.
@@ -92,8 +92,8 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub GPXInhaltAnzeigenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GPXInhaltAnzeigenToolStripMenuItem.Click
-        Dim AufZeichnungenForm As New CacheListForm
-        AufZeichnungenForm.ShowList(gpxFile, Label4.Text)
+        Dim listForm As New CacheListForm
+        listForm.ShowList(gpxFile, Label4.Text)
     End Sub
 
     Private Sub OnlineDokumentationToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OnlineDokumentationToolStripMenuItem.Click
@@ -242,7 +242,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub CopyToGarminImageDirectory(sourcedir As String, copyMisteryTrackerFile As Boolean)
+    Private Sub CopyToGarminImageDirectory(sourcedir As String, copyMysteryTrackerFile As Boolean)
         Dim zielDir As String
         Dim zielPath As String
         Dim fileArray() As String
@@ -325,7 +325,7 @@ Partial Public Class MainForm
 
             MsgBox(rpl(My.Resources.Message1012, counter.ToString, "", "", "", ""), MsgBoxStyle.Information)
             If mysteryTrackerFile <> "" Then
-                If copyMisteryTrackerFile Then
+                If copyMysteryTrackerFile Then
                     'Kopiere Lösungskoordinaten
                     ' The device's GPX folder lies beside GeocachePhotos (imageDir) in both modes.
                     zielDir = imageDir + "..\GPX\"
@@ -414,7 +414,7 @@ Partial Public Class MainForm
 
     Private Function GetGarminImageDirectory() As String
         Dim zielDir As String
-        Dim fod As New FolderBrowserDialog
+        Dim fbd As New FolderBrowserDialog
 
         ' When device analysis found a spoiler-capable device, its image path is used and stored
         ' without asking.
@@ -424,33 +424,33 @@ Partial Public Class MainForm
             Exit Function
         End If
 
-        fod.SelectedPath = GetSetting(registryApp, "Settings", "GarminPath", "")
-        If (fod.SelectedPath <> "" And Not Directory.Exists(fod.SelectedPath)) Then
-            If MsgBox(rpl(My.Resources.Message1014, fod.SelectedPath, "", "", "", ""), (MsgBoxStyle.Exclamation Or MsgBoxStyle.OkCancel)) = MsgBoxResult.Cancel Then
+        fbd.SelectedPath = GetSetting(registryApp, "Settings", "GarminPath", "")
+        If (fbd.SelectedPath <> "" And Not Directory.Exists(fbd.SelectedPath)) Then
+            If MsgBox(rpl(My.Resources.Message1014, fbd.SelectedPath, "", "", "", ""), (MsgBoxStyle.Exclamation Or MsgBoxStyle.OkCancel)) = MsgBoxResult.Cancel Then
                 Return ""
             End If
         End If
 
         ' A system.xml in the saved folder marks it as a device root, and only then is the folder
         ' dialog skipped.
-        If Not File.Exists(fod.SelectedPath + "\system.xml") Then
-            fod.ShowNewFolderButton = False
-            fod.Description = My.Resources.Message1015 + IIf(fod.SelectedPath <> "", " " + rpl(My.Resources.Message1016, fod.SelectedPath, "", "", "", ""), "")
-            If fod.ShowDialog = Windows.Forms.DialogResult.Cancel Then Return ""
-            SaveSetting(registryApp, "Settings", "GarminPath", fod.SelectedPath)
+        If Not File.Exists(fbd.SelectedPath + "\system.xml") Then
+            fbd.ShowNewFolderButton = False
+            fbd.Description = My.Resources.Message1015 + IIf(fbd.SelectedPath <> "", " " + rpl(My.Resources.Message1016, fbd.SelectedPath, "", "", "", ""), "")
+            If fbd.ShowDialog = Windows.Forms.DialogResult.Cancel Then Return ""
+            SaveSetting(registryApp, "Settings", "GarminPath", fbd.SelectedPath)
         End If
-        If Not Directory.Exists(fod.SelectedPath) Then
+        If Not Directory.Exists(fbd.SelectedPath) Then
             MsgBox(My.Resources.Message1017, MsgBoxStyle.Exclamation)
             Return ""
         End If
         ' A folder without system.xml can still be used once the user confirms it.
-        If Not File.Exists(fod.SelectedPath + "\system.xml") Then
+        If Not File.Exists(fbd.SelectedPath + "\system.xml") Then
             If MsgBox(My.Resources.Message1018, (MsgBoxStyle.Question Or MsgBoxStyle.YesNo)) = MsgBoxResult.No Then
                 Return ""
             End If
         End If
         ' Photos always go into GeocachePhotos under the chosen root, which is created if missing.
-        zielDir = fod.SelectedPath + "\GeocachePhotos\"
+        zielDir = fbd.SelectedPath + "\GeocachePhotos\"
         If Directory.Exists(zielDir) = False Then
             Try
                 MkDir(zielDir)
@@ -464,27 +464,27 @@ Partial Public Class MainForm
 
     Private Function GetGarminOwnImageDirectory() As String
         Dim zielDir As String
-        Dim fod As New FolderBrowserDialog
+        Dim fbd As New FolderBrowserDialog
 
-        fod.SelectedPath = GetSetting(registryApp, "Settings", "OwnImagePath", "")
-        If (fod.SelectedPath <> "" And Not Directory.Exists(fod.SelectedPath)) Then
-            If MsgBox(rpl(My.Resources.Message1014, fod.SelectedPath, "", "", "", ""), (MsgBoxStyle.Exclamation Or MsgBoxStyle.OkCancel)) = MsgBoxResult.Cancel Then
+        fbd.SelectedPath = GetSetting(registryApp, "Settings", "OwnImagePath", "")
+        If (fbd.SelectedPath <> "" And Not Directory.Exists(fbd.SelectedPath)) Then
+            If MsgBox(rpl(My.Resources.Message1014, fbd.SelectedPath, "", "", "", ""), (MsgBoxStyle.Exclamation Or MsgBoxStyle.OkCancel)) = MsgBoxResult.Cancel Then
                 Return ""
             End If
         End If
 
-        fod.ShowNewFolderButton = True
-        fod.Description = My.Resources.Message1031 + IIf(fod.SelectedPath <> "", " " + rpl(My.Resources.Message1016, fod.SelectedPath, "", "", "", ""), "")
+        fbd.ShowNewFolderButton = True
+        fbd.Description = My.Resources.Message1031 + IIf(fbd.SelectedPath <> "", " " + rpl(My.Resources.Message1016, fbd.SelectedPath, "", "", "", ""), "")
         ' This dialog is always shown, even when a saved folder exists.
-        If fod.ShowDialog = Windows.Forms.DialogResult.Cancel Then Return ""
-        SaveSetting(registryApp, "Settings", "OwnImagePath", fod.SelectedPath)
+        If fbd.ShowDialog = Windows.Forms.DialogResult.Cancel Then Return ""
+        SaveSetting(registryApp, "Settings", "OwnImagePath", fbd.SelectedPath)
 
-        If Not Directory.Exists(fod.SelectedPath) Then
+        If Not Directory.Exists(fbd.SelectedPath) Then
             MsgBox(My.Resources.Message1017, MsgBoxStyle.Exclamation)
             Return ""
         End If
 
-        zielDir = fod.SelectedPath
+        zielDir = fbd.SelectedPath
         Return zielDir
     End Function
 

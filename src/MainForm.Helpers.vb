@@ -20,15 +20,15 @@ Partial Public Class MainForm
         Dim xPos As Integer
 
         Try
-            Dim vStreamReader As Stream
+            Dim responseStream As Stream
             Dim response As HttpWebResponse = DirectCast(DirectCast(WebRequest.Create(New System.Uri("http://www.example-updates.example/spoilertool/currentversion.dat")), HttpWebRequest).GetResponse(), HttpWebResponse)
 
-            vStreamReader = response.GetResponseStream()
-            Dim reader As New StreamReader(vStreamReader)
+            responseStream = response.GetResponseStream()
+            Dim reader As New StreamReader(responseStream)
             latestVersion = reader.ReadToEnd()
 
             reader.Close()
-            vStreamReader.Close()
+            responseStream.Close()
             response.Close()
         Catch ex As Exception
         End Try

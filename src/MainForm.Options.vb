@@ -83,7 +83,7 @@ Partial Public Class MainForm
         GeräteeigenschaftenAuslesenToolStripMenuItem.Checked = (deviceAnalyze = 1)
         ' The analyzer thread is started by the first load only; a Thread starts once, and a reset
         ' loads again. FormClosing aborts it if it is still running.
-        If deviceAnlayzerThread.ThreadState = Threading.ThreadState.Unstarted Then deviceAnlayzerThread.Start()
+        If deviceAnalyzerThread.ThreadState = Threading.ThreadState.Unstarted Then deviceAnalyzerThread.Start()
 
         garminDir = Val(GetSetting(registryApp, "Settings", "GarminDirectory", "0"))
         GarminZielverzeichnis0.Checked = (garminDir = 0)
@@ -148,8 +148,8 @@ Partial Public Class MainForm
             e.Cancel = True
         End If
         ' This runs on every close attempt, including one cancelled above.
-        If deviceAnlayzerThread.IsAlive Then
-            deviceAnlayzerThread.Abort()
+        If deviceAnalyzerThread.IsAlive Then
+            deviceAnalyzerThread.Abort()
         End If
     End Sub
 

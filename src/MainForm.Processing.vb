@@ -21,26 +21,26 @@ Partial Public Class MainForm
 		'############################################################################################
 		Dim gpxWPT As New Collection
 		'############################################################################################
-		Dim tmpC0 As cacheClass
-		Dim tmpC1 As cacheImageClass
+		Dim cache As cacheClass
+		Dim cacheImage As cacheImageClass
 		'############################################################################################
 		Dim xReader As XmlReader
 		Dim xReaderSettings As XmlReaderSettings
 		Dim fileName() As String
-		Dim filesDir As Integer
+		Dim index As Integer
 		'############################################################################################
-		Dim gpx_WPT As String
+		Dim imageFileName As String
 		Dim cacheListFileName As String
 		Dim cacheList As String
 		'############################################################################################
-		Dim lCou2 As Integer
-		Dim lCou4 As Integer
-		Dim lCou3 As Integer
-		Dim cacheIDLen As Integer
+		Dim imageCount As Integer
+		Dim imageIndex As Integer
+		Dim earlierIndex As Integer
+		Dim captionLen As Integer
 		Dim idxFile As Integer
 		Dim picName As String
 		'############################################################################################
-		Dim updStatText1 As Integer
+		Dim downloadCount As Integer
 		'############################################################################################
 		Dim urlLst As String
 		Dim urlCntr As Integer
@@ -48,7 +48,7 @@ Partial Public Class MainForm
 		'############################################################################################
 		Dim UpdateData As New UpdateStatusEventArgs
 		'############################################################################################
-		Dim inWackel As Boolean
+		Dim inWaypoint As Boolean
 		Dim attributeImagePath As String
 		'############################################################################################
 		If zipfile <> "" Then
@@ -72,9 +72,9 @@ Partial Public Class MainForm
 		UpdateData.progressCur = 0
 		UpdateData.progressMax = 0
 		UpdateStatus(Me, UpdateData)
-		inWackel = False
-		tmpC0 = New cacheClass
-		tmpC1 = New cacheImageClass
+		inWaypoint = False
+		cache = New cacheClass
+		cacheImage = New cacheImageClass
 		xReaderSettings = New XmlReaderSettings
 		' Fragment conformance and disabled character checks let the reader accept files that are
 		' not one well-formed document or that contain invalid characters.
@@ -85,44 +85,44 @@ Partial Public Class MainForm
 		xReader = XmlReader.Create(gpxFile, xReaderSettings)
 		Try
 			Do While xReader.Read
-				' inWackel is true only between wpt tags, so name, url and type elements outside a
+				' inWaypoint is true only between wpt tags, so name, url and type elements outside a
 				' waypoint are ignored.
 				If LCase(xReader.Name) = "wpt" And xReader.NodeType = XmlNodeType.Element Then
-					tmpC0 = New cacheClass
-					inWackel = True
+					cache = New cacheClass
+					inWaypoint = True
 					If xReader.HasAttributes Then
 						Do While xReader.MoveToNextAttribute
 							If LCase(xReader.Name) = "lat" Then
-								tmpC0.lat = Val(xReader.Value)
+								cache.lat = Val(xReader.Value)
 							ElseIf LCase(xReader.Name) = "lon" Then
-								tmpC0.lon = Val(xReader.Value)
+								cache.lon = Val(xReader.Value)
 							End If
 						Loop
 					End If
-				ElseIf LCase(xReader.Name) = "name" And inWackel = True Then
-					tmpC0.id = xReader.ReadString
-				ElseIf LCase(xReader.Name) = "url" And inWackel = True Then
-					tmpC0.url = xReader.ReadString
-				ElseIf LCase(xReader.Name) = "wpt" And xReader.NodeType = XmlNodeType.EndElement And inWackel = True Then
-					inWackel = False
+				ElseIf LCase(xReader.Name) = "name" And inWaypoint = True Then
+					cache.id = xReader.ReadString
+				ElseIf LCase(xReader.Name) = "url" And inWaypoint = True Then
+					cache.url = xReader.ReadString
+				ElseIf LCase(xReader.Name) = "wpt" And xReader.NodeType = XmlNodeType.EndElement And inWaypoint = True Then
+					inWaypoint = False
 					' With Option Compare Text this prefix test ignores case. A Collection key
 					' that already exists throws, which is ignored, so the first waypoint with an
 					' id wins.
-					If Mid(tmpC0.id, 1, 2) = "GC" Then
+					If Mid(cache.id, 1, 2) = "GC" Then
 						Try
-							gpxWPT.Add(tmpC0, tmpC0.id)
+							gpxWPT.Add(cache, cache.id)
 						Catch ex As Exception
 							' do nothing
 						End Try
 					End If
-				ElseIf LCase(xReader.Name) = "type" And inWackel = True Then
-					tmpC0.type = xReader.ReadString
+				ElseIf LCase(xReader.Name) = "type" And inWaypoint = True Then
+					cache.type = xReader.ReadString
 				ElseIf (LCase(xReader.Name) = "groundspeak:logs" And xReader.NodeType = XmlNodeType.Element) Then
 					' do nothing
 				ElseIf (LCase(xReader.Name) = "groundspeak:logs" And xReader.NodeType = XmlNodeType.EndElement) Then
 					' do nothing
 				ElseIf LCase(xReader.Name) = "groundspeak:attribute" And xReader.NodeType = XmlNodeType.Element And xReader.HasAttributes Then
-					tmpC0.attributes.Add(New Attribute(CInt(Int(xReader.GetAttribute("id"))), xReader.GetAttribute("inc") = "1"))
+					cache.attributes.Add(New Attribute(CInt(Int(xReader.GetAttribute("id"))), xReader.GetAttribute("inc") = "1"))
 				End If
 			Loop
 		Catch ex As Exception
@@ -142,24 +142,24 @@ Partial Public Class MainForm
 			UpdateData.boxText2 = My.Resources.Message1022
 			UpdateStatus(Me, UpdateData)
 			fileName = Directory.GetFiles(outputDir, "*.jpg")
-			For filesDir = LBound(fileName) To UBound(fileName)
-				gpx_WPT = Path.GetFileName(fileName(filesDir))
+			For index = LBound(fileName) To UBound(fileName)
+				imageFileName = Path.GetFileName(fileName(index))
 				' The text before the first underscore is taken as the cache id, so "GC12AB_x.jpg"
 				' belongs to GC12AB. Names without an underscore, or starting with one, are never
 				' deleted.
-				idxFile = InStr(gpx_WPT, "_", CompareMethod.Text)
+				idxFile = InStr(imageFileName, "_", CompareMethod.Text)
 				If idxFile > 1 Then
-					If Not gpxWPT.Contains(Mid(gpx_WPT, 1, idxFile - 1)) Then
+					If Not gpxWPT.Contains(Mid(imageFileName, 1, idxFile - 1)) Then
 						Try
-							Kill(fileName(filesDir))
+							Kill(fileName(index))
 						Catch
 						End Try
 					End If
 				End If
 			Next
 		End If
-		lCou2 = Directory.GetFiles(outputDir).Length
-		UpdateData.boxText2 = Trim(Str(lCou2)) & " " & My.Resources.Message1010
+		imageCount = Directory.GetFiles(outputDir).Length
+		UpdateData.boxText2 = Trim(Str(imageCount)) & " " & My.Resources.Message1010
 		UpdateStatus(Me, UpdateData)
 		cacheListFileName = outputDir & "cachelist.dat"
 		cacheList = ""
@@ -168,16 +168,16 @@ Partial Public Class MainForm
 		End If
 		urlLst = ""
 		urlCntr = 0
-		For filesDir = 1 To gpxWPT.Count
-			tmpC0 = gpxWPT(filesDir)
-			UpdateData.progressCur = filesDir
-			UpdateData.boxText3 = Trim(Str(filesDir)) & " - " & tmpC0.id
+		For index = 1 To gpxWPT.Count
+			cache = gpxWPT(index)
+			UpdateData.progressCur = index
+			UpdateData.boxText3 = Trim(Str(index)) & " - " & cache.id
 			UpdateStatus(Me, UpdateData)
 			If cancelFlag Then
 				Exit For
 			End If
-			If createAttributes = 1 AndAlso tmpC0.attributes.Count > 0 Then
-				attributeImagePath = outputDir & tmpC0.id & "_Attributes.jpg"
+			If createAttributes = 1 AndAlso cache.attributes.Count > 0 Then
+				attributeImagePath = outputDir & cache.id & "_Attributes.jpg"
 				If IsInOutputDir(outputDir, attributeImagePath) Then
 					If File.Exists(attributeImagePath) Then
 						File.Delete(attributeImagePath)
@@ -185,7 +185,7 @@ Partial Public Class MainForm
 					' The attribute picture is 200×320 and is redrawn on every run, replacing the
 					' old one.
 					' GetFullPath gives GDI+ the "\" path in this system's form.
-					With PaintAttributesImage(tmpC0.attributes, 200, 320)
+					With PaintAttributesImage(cache.attributes, 200, 320)
 						.Save(Path.GetFullPath(attributeImagePath), Imaging.ImageFormat.Jpeg)
 						.Dispose()
 					End With
@@ -193,36 +193,36 @@ Partial Public Class MainForm
 			End If
 			'############################################################################################
 			' cacheList holds one id a line, so an id counts as listed only as a whole line.
-			If getAllFiles <> 2 AndAlso Not (selMode = 2 And InStr(vbCrLf & cacheList, vbCrLf & tmpC0.id & vbCrLf, CompareMethod.Text) > 0) Then
-				If InStr(vbCrLf & cacheList, vbCrLf & tmpC0.id & vbCrLf, CompareMethod.Text) = 0 Then
-					cacheList = cacheList & tmpC0.id & vbCrLf
+			If getAllFiles <> 2 AndAlso Not (selMode = 2 And InStr(vbCrLf & cacheList, vbCrLf & cache.id & vbCrLf, CompareMethod.Text) > 0) Then
+				If InStr(vbCrLf & cacheList, vbCrLf & cache.id & vbCrLf, CompareMethod.Text) = 0 Then
+					cacheList = cacheList & cache.id & vbCrLf
 				End If
 				'##########################################################################################
-				If Not (selMode = 1 And CacheHasImages(outputDir, tmpC0.id)) Then
-					urlLst = urlLst + IIf(urlLst <> "", ",", "") + tmpC0.id
+				If Not (selMode = 1 And CacheHasImages(outputDir, cache.id)) Then
+					urlLst = urlLst + IIf(urlLst <> "", ",", "") + cache.id
 					urlCntr += 1
 					'##########################################################################################
 				End If
 			End If
 			' Ids go to the web service in batches of up to 50. The batch is also sent at the last
 			' cache, queued or skipped, so a partial batch is not left over.
-			If urlCntr >= 50 Or (filesDir = gpxWPT.Count And urlCntr > 0) Then
+			If urlCntr >= 50 Or (index = gpxWPT.Count And urlCntr > 0) Then
 				Dim wsData() As WS_Geocache = WebService.GetGeocacheLiveData(urlLst, useCookie)
 				If wsData IsNot Nothing Then
 					For Each tmpCache As WS_Geocache In wsData
 						If tmpCache.images IsNot Nothing AndAlso tmpCache.images.Count > 0 Then
 							' referenceCode is used as the Collection key, so it has to
 							' match the GPX name of the cache.
-							Dim bmwCache As cacheClass = gpxWPT(tmpCache.referenceCode)
+							Dim gpxCache As cacheClass = gpxWPT(tmpCache.referenceCode)
 							For Each tmpImage As WS_Image In tmpCache.images
 								' Images are matched by URL, so an image already in the
 								' list is not added twice.
-								tmpC1 = bmwCache.getImageByURL(tmpImage.url)
-								If tmpC1 Is Nothing Then
-									tmpC1 = New cacheImageClass
-									tmpC1.text = tmpImage.description
-									tmpC1.url = tmpImage.url
-									bmwCache.imageList.Add(tmpC1)
+								cacheImage = gpxCache.getImageByURL(tmpImage.url)
+								If cacheImage Is Nothing Then
+									cacheImage = New cacheImageClass
+									cacheImage.text = tmpImage.description
+									cacheImage.url = tmpImage.url
+									gpxCache.imageList.Add(cacheImage)
 								End If
 							Next
 						End If
@@ -238,47 +238,47 @@ Partial Public Class MainForm
 			End If
 			'############################################################################################
 		Next
-		For filesDir = 1 To gpxWPT.Count
-			tmpC0 = gpxWPT(filesDir)
-			UpdateData.progressCur = filesDir
-			UpdateData.boxText3 = Trim(Str(filesDir)) & " - " & tmpC0.id
+		For index = 1 To gpxWPT.Count
+			cache = gpxWPT(index)
+			UpdateData.progressCur = index
+			UpdateData.boxText3 = Trim(Str(index)) & " - " & cache.id
 			UpdateStatus(Me, UpdateData)
-			updStatText1 = 0
+			downloadCount = 0
 			If cancelFlag Then
 				Exit For
 			End If
-			If tmpC0.imageList.Count Then
+			If cache.imageList.Count Then
 				' Repeated captions get numbered suffixes so each image gets its own file name.
-				' cacheIDLen keeps the bare caption's length, so later matches replace the suffix
+				' captionLen keeps the bare caption's length, so later matches replace the suffix
 				' instead of stacking it. Three images titled "Spoiler" become "Spoiler", "Spoiler
 				' (1)" and "Spoiler (2)".
-				For lCou4 = 2 To tmpC0.imageList.Count
-					tmpC1 = tmpC0.imageList(lCou4 - 1)
-					cacheIDLen = Len(tmpC1.text)
+				For imageIndex = 2 To cache.imageList.Count
+					cacheImage = cache.imageList(imageIndex - 1)
+					captionLen = Len(cacheImage.text)
 					Cnt = 0
-					For lCou3 = 1 To lCou4 - 1
-						If tmpC1.text = tmpC0.imageList(lCou3 - 1).text Then
+					For earlierIndex = 1 To imageIndex - 1
+						If cacheImage.text = cache.imageList(earlierIndex - 1).text Then
 							Cnt = Cnt + 1
-							tmpC1.text = Mid(tmpC1.text, 1, cacheIDLen) & " (" & Cnt.ToString & ")"
+							cacheImage.text = Mid(cacheImage.text, 1, captionLen) & " (" & Cnt.ToString & ")"
 						End If
 					Next
 				Next
-				For Each tmpC1 In tmpC0.imageList
+				For Each cacheImage In cache.imageList
 					' This reads as (getAllFiles = 0) = False, so any nonzero getAllFiles takes
 					' every image, and 0 takes only captions that isSpoilerImage accepts.
-					If getAllFiles = 0 = False OrElse isSpoilerImage(tmpC1.text) = True Then
+					If getAllFiles = 0 = False OrElse isSpoilerImage(cacheImage.text) = True Then
 						' The name is id, underscore and HTML-decoded caption, with characters not
 						' allowed in Windows names removed or turned into spaces, and quotes
 						' turned into apostrophes. The whole name is cut to 100 characters before
 						' ".jpg". "GC12AB" with "Ort: Baum/Stein" gives "GC12AB_Ort  Baum
 						' Stein.jpg".
-						picName = outputDir & Mid(tmpC0.id & "_" & Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Trim(HttpUtility.HtmlDecode(tmpC1.text)), "?", ""), "*", ""), "&", ""), ":", " "), "/", " "), "\", " "), "<", " "), ">", " "), """", "'"), vbCrLf, " "), 1, 100) & ".jpg"
+						picName = outputDir & Mid(cache.id & "_" & Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Trim(HttpUtility.HtmlDecode(cacheImage.text)), "?", ""), "*", ""), "&", ""), ":", " "), "/", " "), "\", " "), "<", " "), ">", " "), """", "'"), vbCrLf, " "), 1, 100) & ".jpg"
 						If File.Exists(picName) = False AndAlso IsInOutputDir(outputDir, picName) Then
-							updStatText1 += 1
-							UpdateData.boxText3 = Str(filesDir) & " - " & tmpC0.id & " (" & Trim(Str(updStatText1)) & ")"
+							downloadCount += 1
+							UpdateData.boxText3 = Str(index) & " - " & cache.id & " (" & Trim(Str(downloadCount)) & ")"
 							UpdateStatus(Me, UpdateData)
 							Try
-								DownloadImage.ImageLocation = tmpC1.url
+								DownloadImage.ImageLocation = cacheImage.url
 								DownloadImage.Load()
 								' Size limits are checked before rotation, so they apply to the
 								' orientation as downloaded.
@@ -296,22 +296,22 @@ Partial Public Class MainForm
 								Try
 									DownloadImage.Image.Save(Path.GetFullPath(picName), Imaging.ImageFormat.Jpeg)
 									DownloadImage.Image.Dispose()
-									lCou2 = lCou2 + 1
-									UpdateData.boxText2 = Trim(Str(lCou2)) & " " & My.Resources.Message1010
+									imageCount = imageCount + 1
+									UpdateData.boxText2 = Trim(Str(imageCount)) & " " & My.Resources.Message1010
 									UpdateStatus(Me, UpdateData)
 									If addCoordinates = 1 Then
-										AddGeoTagToImage(tmpC0, picName)
+										AddGeoTagToImage(cache, picName)
 									End If
 								Catch ex As Exception
 									If showError Then
-										If MsgBox(rpl(My.Resources.Message1024, picName, tmpC0.id, ex.Message), MsgBoxStyle.Exclamation + MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
+										If MsgBox(rpl(My.Resources.Message1024, picName, cache.id, ex.Message), MsgBoxStyle.Exclamation + MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
 											cancelFlag = True
 										End If
 									End If
 								End Try
 							Catch ex As Exception
 								If showError Then
-									If MsgBox(rpl(My.Resources.Message1025, tmpC1.text, tmpC0.id, ex.Message), MsgBoxStyle.Exclamation + MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
+									If MsgBox(rpl(My.Resources.Message1025, cacheImage.text, cache.id, ex.Message), MsgBoxStyle.Exclamation + MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
 										cancelFlag = True
 									End If
 								End If

@@ -60,13 +60,13 @@ Partial Public Class MainForm
     ''' </summary>
     Private Const debugLog As Boolean = True
 
-    Private deviceAnalyze As Integer = 0 ' 0=nicht analyisert, 1=wird an deviceAnlayzerThread übergeben, 2= in Arbeit
+    Private deviceAnalyze As Integer = 0 ' 0=nicht analyisert, 1=wird an deviceAnalyzerThread übergeben, 2= in Arbeit
     Private device As New deviceClass
     ''' <summary>
     ''' Like the GPX thread, this one is created once with the form and can be started only once. A
     ''' repeated device analysis needs a fresh Thread.
     ''' </summary>
-    Private deviceAnlayzerThread As New Thread(AddressOf DeviceAnalyzer)
+    Private deviceAnalyzerThread As New Thread(AddressOf DeviceAnalyzer)
 
     Private components As System.ComponentModel.IContainer
 
