@@ -90,14 +90,13 @@ Partial Public Class MainForm
         GarminZielverzeichnis1.Checked = (garminDir = 1)
         GarminZielverzeichnis2.Checked = (garminDir = 2)
         Button2.Text = My.Resources.Message1038
-        ' The delay is stored as its value (0, 1, 3, 5 or minMB), not as a menu index.
-        ' Changing minMB means a saved minMB value no longer checks any item.
+        ' The delay is stored as its value (0, 1, 3, 5 or 10), not as a menu index.
         dnlDelay = Val(GetSetting(registryApp, "Settings", "Delay", "0"))
         DelayToolStripMenuItem0.Checked = (dnlDelay = 0)
         DelayToolStripMenuItem1.Checked = (dnlDelay = 1)
         DelayToolStripMenuItem2.Checked = (dnlDelay = 3)
         DelayToolStripMenuItem3.Checked = (dnlDelay = 5)
-        DelayToolStripMenuItem4.Checked = (dnlDelay = minMB)
+        DelayToolStripMenuItem4.Checked = (dnlDelay = 10)
         showError = Val(GetSetting(registryApp, "Settings", "ShowError", "1"))
         ShowErrorMessagesToolStripMenuItem.Checked = (showError = 1)
         offsetMode = Val(GetSetting(registryApp, "Settings", "OffsetMode", "0"))
@@ -134,7 +133,7 @@ Partial Public Class MainForm
         ' start option was given and Button1 is enabled.
         EnableButton()
         ' Button1_Click is called directly here, not through a real click.
-        If startOption > 0 And Button1.Enabled Then Button1_Click(vbNull, New EventArgs())
+        If startOption > 0 And Button1.Enabled Then Button1_Click(Nothing, New EventArgs())
     End Sub
 
     ''' <summary>
@@ -358,8 +357,7 @@ Partial Public Class MainForm
         If sender.Equals(DelayToolStripMenuItem1) Then dnlDelay = 1
         If sender.Equals(DelayToolStripMenuItem2) Then dnlDelay = 3
         If sender.Equals(DelayToolStripMenuItem3) Then dnlDelay = 5
-        ' Item 4 stores whatever minMB holds, and Load compares against the same value.
-        If sender.Equals(DelayToolStripMenuItem4) Then dnlDelay = minMB
+        If sender.Equals(DelayToolStripMenuItem4) Then dnlDelay = 10
 
         SaveSetting(registryApp, "Settings", "Delay", Trim(Str(dnlDelay)))
     End Sub

@@ -347,9 +347,9 @@ Partial Public Class MainForm
 		' The next step starts by itself only when the run was not cancelled and its button is
 		' enabled.
 		If Not cancelFlag And startOption = 1 And Button2.Enabled Then
-			Button2_Click(vbNull, New System.EventArgs)
+			Button2_Click(Nothing, New System.EventArgs)
 		ElseIf Not cancelFlag And startOption = 2 And Button3.Enabled Then
-			Button3_Click(vbNull, New System.EventArgs)
+			Button3_Click(Nothing, New System.EventArgs)
 		End If
 		FlushMemory()
 		FinishThread(Me, EventArgs.Empty)
@@ -525,8 +525,7 @@ Partial Public Class MainForm
 
 
 	Private Sub WriteDebugLog(ByVal cache As String, ByVal text As String)
-		' minMB sets the width of the cache-id column.
-		File.AppendAllText(Path.GetDirectoryName(gpxFile) & "\debuglog.txt", Format(Now, "dd.MM.yy HH:mm:ss.fff") & " " & cache.PadRight(minMB) & text & vbCrLf)
+		File.AppendAllText(Path.GetDirectoryName(gpxFile) & "\debuglog.txt", Format(Now, "dd.MM.yy HH:mm:ss.fff") & " " & cache.PadRight(10) & text & vbCrLf)
 	End Sub
 
 	Public Sub FlushMemory()
