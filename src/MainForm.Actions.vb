@@ -106,9 +106,7 @@ Partial Public Class MainForm
         ' Seconds to live is turned into a local clock time for the next refresh of the call
         ' quota.
         If user.geocacheLimits.fullCallsSecondsToLive > 0 Then
-            Dim tempDateTime As Date = Now()
-            tempDateTime = tempDateTime.AddSeconds(user.geocacheLimits.fullCallsSecondsToLive)
-            callLimit = "Refresh at " + tempDateTime.ToString
+            callLimit = "Refresh at " + Now().AddSeconds(user.geocacheLimits.fullCallsSecondsToLive).ToString
         End If
         MsgBox(Application.ProductName & " - " & Application.ProductVersion & vbNewLine & "©2011,2019 Max Muster (MM01)" & vbNewLine & "info@geotools.example" & vbNewLine & vbNewLine & user.username & vbNewLine & "Remaining Requests: " & user.geocacheLimits.fullCallsRemaining.ToString & vbNewLine & callLimit, MsgBoxStyle.Information)
     End Sub
@@ -463,7 +461,6 @@ Partial Public Class MainForm
     End Function
 
     Private Function GetGarminOwnImageDirectory() As String
-        Dim zielDir As String
         Dim fbd As New FolderBrowserDialog
 
         fbd.SelectedPath = GetSetting(registryApp, "Settings", "OwnImagePath", "")
@@ -484,8 +481,7 @@ Partial Public Class MainForm
             Return ""
         End If
 
-        zielDir = fbd.SelectedPath
-        Return zielDir
+        Return fbd.SelectedPath
     End Function
 
     Private Function CheckFreeDiskSpace(drivepath As Object) As Boolean

@@ -6,11 +6,6 @@ Imports System.IO
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-#Region "Vriables"
-    'Threads
-
-#End Region
-
 #Region "Methoden"
     ''' <summary>
     ''' Check for latest version
@@ -21,7 +16,7 @@ Partial Public Class MainForm
 
         Try
             Dim responseStream As Stream
-            Dim response As HttpWebResponse = DirectCast(DirectCast(WebRequest.Create(New System.Uri("http://www.example-updates.example/spoilertool/currentversion.dat")), HttpWebRequest).GetResponse(), HttpWebResponse)
+            Dim response As HttpWebResponse = DirectCast(WebRequest.Create(New System.Uri("http://www.example-updates.example/spoilertool/currentversion.dat")).GetResponse(), HttpWebResponse)
 
             responseStream = response.GetResponseStream()
             Dim reader As New StreamReader(responseStream)

@@ -445,9 +445,7 @@ Partial Public Class MainForm
 		MysteryTrackerToolStripMenuItem.Enabled = gpxFile <> ""
 		GeräteinformationAnzeigenToolStripMenuItem.Enabled = device.isAvailable
 		ImageoffsetToolStripMenuItem.Enabled = (addCoordinates = 1)
-		' #238
 		GPXInhaltAnzeigenToolStripMenuItem.Enabled = gpxFile <> ""
-		' #Gerät
 		If deviceAnalyze = 1 Then
 			' With device analysis on, spoiler copying needs a device that supports spoilers, and
 			' geotagging needs a device without that support. Both buttons are off when no device
@@ -502,25 +500,23 @@ Partial Public Class MainForm
 	End Sub
 
 	Private Sub ResizeImageToMax()
-		Dim pic As PictureBox = DownloadImage
 		Dim Ratio As Decimal
 		Dim grphNew As Bitmap
 		Dim grphOld As Bitmap
-		If pic.Image.Width > spoilerMax_X Or pic.Image.Height > spoilerMax_Y Then
+		If DownloadImage.Image.Width > spoilerMax_X Or DownloadImage.Image.Height > spoilerMax_Y Then
 			' One ratio fits both limits and keeps the aspect ratio. 4000×3000 with limits
 			' 1024×768 gives a ratio of 0.256 and a size of 1024×768.
-			Ratio = 1 / Math.Max(pic.Image.Width / spoilerMax_X, pic.Image.Height / spoilerMax_Y)
-			grphOld = New Bitmap(pic.Image)
+			Ratio = 1 / Math.Max(DownloadImage.Image.Width / spoilerMax_X, DownloadImage.Image.Height / spoilerMax_Y)
+			grphOld = New Bitmap(DownloadImage.Image)
 			grphNew = New Bitmap(CInt(grphOld.Width * Ratio), CInt(grphOld.Height * Ratio))
 			With Graphics.FromImage(grphNew)
 				.DrawImage(grphOld, 0, 0, grphNew.Width + 1, grphNew.Height + 1)
 				.Dispose()
 			End With
 			grphOld.Dispose()
-			pic.Image.Dispose()
-			pic.Image = grphNew
+			DownloadImage.Image.Dispose()
+			DownloadImage.Image = grphNew
 		End If
-		pic = Nothing
 	End Sub
 
 
